@@ -351,7 +351,7 @@ Partial Public Class GetGeoForm
             ' "_settings.txt" is 13 characters, so "...\Output\Berlin_settings.txt" lists as
             ' "Berlin".
             If f.Substring(f.Length - 13) = "_settings.txt" Then
-                Dim g As String = f.Substring(f.LastIndexOf("\"c) + 1)
+                Dim g As String = Path.GetFileName(f)
 
                 ComboBox5.Items.Add(g.Substring(0, g.Length - 13))
                 ' The limit counts every item already in the list, folder profiles included, so
@@ -560,11 +560,6 @@ Partial Public Class GetGeoForm
 
     End Sub
 
-    'query type
-
-    Private Sub RadioButton2_CheckedChanged(sender As Object, e As MouseEventArgs) Handles Me.bboxquery, longtitude.TextChanged, latitude.TextChanged, RadioButton2.MouseClick, RadioButton2.CheckedChanged, TextBox8.TextChanged, TextBox7.TextChanged, RadioButton4.MouseClick
-
-    End Sub
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         ' Only confirms the abort. The actual stop depends on whatever reads the shared cancel
         ' flag.

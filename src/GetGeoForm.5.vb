@@ -587,7 +587,7 @@ Partial Public Class GetGeoForm
     ''' <summary>
     ''' Manual batch add. It is refused while photodescA is True.
     ''' </summary>
-    Private Sub Button7_Click(sender As Object, e As MouseEventArgs)
+    Private Sub Button7_Click(sender As Object, e As MouseEventArgs) Handles Button7.MouseClick
         If photodescA = False Then
             AddQueryToBatch(False)
         Else

@@ -20,7 +20,7 @@ Partial Public Class GetGeoForm
     ''' Shared, so every GetGeoForm instance reads and edits the same list, even though the start
     ''' window builds a new form on each click; entry i matches context menu item i + 3.
     ''' </summary>
-    Public Shared BatchQuery As List(Of SearchCriteria)
+    Public Shared BatchQuery As New List(Of SearchCriteria)
 #Region "queryitem structure"
 	Public Delegate Sub bboxqueryEventHandler(sender As Object, e As EventArgs)
 	Public Delegate Sub querytypeselEventHandler(sender As Object, e As EventArgs)

@@ -13,6 +13,19 @@ Partial Public Class GetGeoForm
     ''' when False, it goes ahead with the empty value.
     ''' </summary>
     Public Shared photodescA As Boolean
+    ''' <summary>
+    ''' Set by Button6 (Abort); the batch run leaves through its Finally block when it is True.
+    ''' </summary>
+    Private cancel As Boolean
+    ''' <summary>
+    ''' In test mode the batch run sends only the first query round of each tile.
+    ''' </summary>
+    Private test As Boolean
+    ''' <summary>
+    ''' The key that Load compares MainForm.TextBox1 with in photodescA mode. None is set here.
+    ''' </summary>
+    Private Shared gridNumber As String
+    Private Shared ReadOnly versionnumber As String = My.Application.Info.Version.ToString
 
     Friend WithEvents radius As System.Windows.Forms.TextBox
     Friend WithEvents longtitude As System.Windows.Forms.TextBox

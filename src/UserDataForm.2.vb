@@ -17,63 +17,72 @@ Partial Public Class UserDataForm
     ''' Prefix for every data folder; paths are built by plain concatenation such as AppPath &amp;
     ''' "Output\...", so it must end with a path separator.
     ''' </summary>
-    Public AppPath As String
+    Public AppPath As String = Application.StartupPath & "\"
     ''' <summary>
     ''' Guards the handlers so that loadIndex runs only when this flag is still False.
     ''' </summary>
     Public index_loaded As Boolean
-    Public UserIndex_Path As String
+    Public UserIndex_Path As String = AppPath & "Output\02_UserData\UserIndex.txt"
+    Public UserLocationIndex_Path As String = AppPath & "Output\02_UserData\UserLocationIndex.txt"
+    Public UserGeocodeIndex_Path As String = AppPath & "Output\02_UserData\UserGeocodeIndex.txt"
+    Public LocationGeocodeIndex_Path As String = AppPath & "Output\02_UserData\LocationGeocodeIndex.txt"
     ''' <summary>
     ''' User ID to status code; the codes this form assigns are 0, 1, 2 and 4, and
     ''' resultcaseLoadedList is indexed by these values.
     ''' </summary>
-    Public IndexDict As Dictionary(Of String, Integer)
+    Public IndexDict As New Dictionary(Of String, Integer)
     ''' <summary>
     ''' Receives only IDs that a photo import adds to the index for the first time; it is cleared
     ''' before each photo import.
     ''' </summary>
-    Public IndexDict_New As Dictionary(Of String, Integer)
+    Public IndexDict_New As New Dictionary(Of String, Integer)
     ''' <summary>
     ''' Distinct user IDs seen in the current import; the first row of an ID wins and later rows for
     ''' it are ignored.
     ''' </summary>
-    Public LoadedUserIDs As HashSet(Of String)
+    Public LoadedUserIDs As New HashSet(Of String)
     ''' <summary>
     ''' Read at indexes 0 to 5 for the statistics labels; it is filled by updateResultcaseList.
     ''' </summary>
-    Public resultcaseList As List(Of Long)
+    Public resultcaseList As New List(Of Long)
     ''' <summary>
     ''' Per-status counts of loaded IDs that were already in the index: index n counts IDs whose
     ''' status was n.
     ''' </summary>
-    Public resultcaseLoadedList As List(Of Long)
+    Public resultcaseLoadedList As New List(Of Long)
     ''' <summary>
     ''' User ID to location text; semicolons from the file have already been turned into commas.
     ''' </summary>
-    Public UserLocationDict As Dictionary(Of String, String)
-    Public UserLocationDict_New As Dictionary(Of String, String)
+    Public UserLocationDict As New Dictionary(Of String, String)
+    Public UserLocationDict_New As New Dictionary(Of String, String)
     ''' <summary>
     ''' Keyed by user ID: it holds each loaded user that has a location at least two characters
     ''' long.
     ''' </summary>
-    Public LoadedUserLocations As HashSet(Of String)
+    Public LoadedUserLocations As New HashSet(Of String)
     ''' <summary>
     ''' May hold the same location more than once when several users share it, so the "Remaining"
     ''' count counts users rather than distinct places.
     ''' </summary>
-    Public LocationsToBeGeocoded As List(Of String)
-    Public UnsuccessfulGeocodes As List(Of String)
+    Public LocationsToBeGeocoded As New List(Of String)
+    Public UnsuccessfulGeocodes As New List(Of String)
     ''' <summary>
     ''' Geocode name to (latitude, longitude); the pair's Key is latitude and its Value is
     ''' longitude, and only in-range coordinates are stored.
     ''' </summary>
-    Public LocationGeocodeDict As Dictionary(Of String, KeyValuePair(Of Double, Double))
+    Public LocationGeocodeDict As New Dictionary(Of String, KeyValuePair(Of Double, Double))
+    Public LocationGeocodeDict_New As New Dictionary(Of String, KeyValuePair(Of Double, Double))
+    ''' <summary>
+    ''' User ID to the (latitude, longitude) pair of the user's geocoded location.
+    ''' </summary>
+    Public UserLocationGeocodeDict As New Dictionary(Of String, KeyValuePair(Of Double, Double))
+    Public UserLocationGeocodeDict_New As New Dictionary(Of String, KeyValuePair(Of Double, Double))
     ''' <summary>
     ''' Every geocode name seen so far, successful or not, so the first row with a given name
     ''' decides its outcome.
     ''' </summary>
-    Public LoadedGeocodes As HashSet(Of String)
-    Public UserLoadedGeocodes As HashSet(Of String)
+    Public LoadedGeocodes As New HashSet(Of String)
+    Public UserLoadedGeocodes As New HashSet(Of String)
     ''' <summary>
     ''' Index into LocationsToBeGeocoded of the location shown in Label86.
     ''' </summary>
@@ -782,7 +791,7 @@ Partial Public Class UserDataForm
     ''' Only files whose names start with "000M" or "000N" are passed on, with True for "000M" and
     ''' False for "000N"; other files are skipped.
     ''' </summary>
-    Private Sub loadOldUserData()
+    Private Sub loadOldUserData() Handles Button11.Click
 
         Dim strUserDataPath As String = AppPath & "Output\02_UserData\01_UserData\"
         Dim loadedLocations As Integer = 0
@@ -806,9 +815,9 @@ Partial Public Class UserDataForm
 
         For Each strFilePath As String In allFilePaths
 
-            If strFilePath.Substring(strFilePath.LastIndexOf("\") + 1).Substring(0, 4) = "000M" Then
+            If IO.Path.GetFileName(strFilePath).Substring(0, 4) = "000M" Then
                 rewrite_OldUserData(strFilePath, True)
-            ElseIf strFilePath.Substring(strFilePath.LastIndexOf("\") + 1).Substring(0, 4) = "000N" Then
+            ElseIf IO.Path.GetFileName(strFilePath).Substring(0, 4) = "000N" Then
                 rewrite_OldUserData(strFilePath, False)
             End If
 

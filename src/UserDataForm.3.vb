@@ -116,7 +116,7 @@ Partial Public Class UserDataForm
     ''' Candidate files are collected first and then converted one by one; a name starting 000M is
     ''' parsed with quote qualifiers, 000N with a plain split, and any other name is left alone.
     ''' </summary>
-    Private Sub loadOldGeocodeData()
+    Private Sub loadOldGeocodeData() Handles Button14.Click
 
         Dim outputFamousName As String
         Dim strFolder As String = AppPath & "Output\02_UserData\02_GeocodeData\"
@@ -144,10 +144,10 @@ Partial Public Class UserDataForm
 
             ' Compares the first four characters of the bare file name, so 000M_Trip.txt takes the
             ' qualifier path.
-            If geocodeFile.Substring(geocodeFile.LastIndexOf("\"c) + 1).Substring(0, 4) = "000M" Then
+            If IO.Path.GetFileName(geocodeFile).Substring(0, 4) = "000M" Then
                 rewrite_OldUserData(geocodeFile, True)
 
-            ElseIf geocodeFile.Substring(geocodeFile.LastIndexOf("\"c) + 1).Substring(0, 4) = "000N" Then
+            ElseIf IO.Path.GetFileName(geocodeFile).Substring(0, 4) = "000N" Then
 
                 rewrite_OldUserData(geocodeFile, False)
 
@@ -178,9 +178,9 @@ Partial Public Class UserDataForm
         ' Multiline only affects ^ and $, which the pattern does not use, and IgnoreCase matters
         ' only when the delimiter or qualifier is a letter; a new compiled Regex is built on every
         ' call.
-        options = Text.RegularExpressions.RegexOptions.Multiline Or Text.RegularExpressions.RegexOptions.Compiled
+        options = System.Text.RegularExpressions.RegexOptions.Multiline Or System.Text.RegularExpressions.RegexOptions.Compiled
         If ignoreCase Then
-            options = options Or Text.RegularExpressions.RegexOptions.IgnoreCase
+            options = options Or System.Text.RegularExpressions.RegexOptions.IgnoreCase
         End If
         Dim reEscapedComma As New Regex(pattern, options)
         Return reEscapedComma.Split(expression)
@@ -192,6 +192,8 @@ Partial Public Class UserDataForm
         ' caching beyond this form.
         If Directory.Exists(AppPath & "FlickrCache") = False Then Directory.CreateDirectory(AppPath & "FlickrCache")
         Cache.CacheLocation = AppPath & "FlickrCache"
+        Directory.CreateDirectory(AppPath & "Output\02_UserData\01_UserData")
+        Directory.CreateDirectory(AppPath & "Output\02_UserData\02_GeocodeData")
 
     End Sub
 
