@@ -16,7 +16,7 @@ Partial Public Class GetGeoForm
     ''' <summary>
     ''' Set by Button6 (Abort); the batch run leaves through its Finally block when it is True.
     ''' </summary>
-    Private cancel As Boolean
+    Private Shared cancel As Boolean
     ''' <summary>
     ''' In test mode the batch run sends only the first query round of each tile.
     ''' </summary>
