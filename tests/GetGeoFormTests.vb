@@ -70,8 +70,8 @@ Public Class GetGeoFormTests
         Dim part = File.ReadAllLines(Path.Combine(folder, "Berlin_Part1_43_Tile4.txt"))
         Assert.That(part(0), [Is].EqualTo("ID,Latitude,Longitude,NAME,URL,PhotoID,Owner,UserID,DateTaken,UploadDate,Views,Tags,MTags"))
         Assert.That(part.Skip(1).Select(Function(l) l.Split(","c)(5)).Distinct().Count(), [Is].EqualTo(43))
-        ' Five ring points for each of the four tiles.
-        Assert.That(File.ReadAllLines(Path.Combine(folder, "GridCoordinates.txt")).Length, [Is].EqualTo(21))
+        ' Five ring points and the tile's south-west point for each of the four tiles.
+        Assert.That(File.ReadAllLines(Path.Combine(folder, "GridCoordinates.txt")).Length, [Is].EqualTo(25))
         Assert.That(File.ReadAllLines(Path.Combine(folder, "log.txt")), Has.Member("Total photos found: 43"))
         Assert.That(File.Exists(Path.Combine(folder, "settings.txt")))
         StringAssert.EndsWith("All done." & vbLf, form.Outputtextbox.Text.Replace(vbCr, ""))
@@ -211,20 +211,27 @@ Public Class GetGeoFormTests
 
         ' Label29 copies the left edge into the right one.
         Raise(Find(Of Label)(form, "Label29"), "OnClick", EventArgs.Empty)
-        Assert.That(Box("TextBox2").Text, [Is].Not.EqualTo("13.3"))
+        ' and then anchors the box on it, moving the left edge one box width west.
+        Assert.That(Box("TextBox2").Text, [Is].EqualTo("13.3"))
+        Assert.That(Val(Box("TextBox3").Text), [Is].EqualTo(13.3 - 10000 / 88896).Within(0.000001))
 
         Box("TextBox10").Text = "0,5"
         Answer("OK")
         Validate(Box("TextBox10"))
         Assert.That(Messages, [Is].EqualTo({"Number must be equal or greater than 1 (km)."}))
+        ' The field keeps the focus, so closing validates it again; a valid size lets it close.
+        Box("TextBox10").Text = "2"
     End Sub
 
     <Test>
     Public Sub ClosingTheWindowSavesItsSettings()
         form.TextBox1.Text = "Closed"
         form.radius.Text = "7"
+        Box("TextBox7").Text = "12"
         form.Close()
+        ' In box mode the box size is saved and the radius is not.
         Assert.That(MySettings.Default.queryname, [Is].EqualTo("Closed"))
-        Assert.That(MySettings.Default.radius, [Is].EqualTo("7"))
+        Assert.That(MySettings.Default.bboxwidth, [Is].EqualTo("12"))
+        Assert.That(MySettings.Default.radius, [Is].Not.EqualTo("7"))
     End Sub
 End Class

@@ -48,7 +48,8 @@ Public Module UiDriver
     End Sub
 
     Public Sub MenuClick(menu As ToolStrip, text As String)
-        menu.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = text).PerformClick()
+        ' A mouse click on a shown menu raises ItemClicked; Mono's PerformClick does not.
+        Raise(menu, "OnItemClicked", New ToolStripItemClickedEventArgs(menu.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = text)))
     End Sub
 
     ''' <summary>Shows a form and lets it finish loading.</summary>
