@@ -12,8 +12,7 @@ Public Class GetGeoFormTests
         UiDriver.Reset()
         MySettings.Default.Reset()
         If Directory.Exists(outputFolder) Then Directory.Delete(outputFolder, True)
-        MyProject.Forms.OptionsDataForm.TextBox1.Text = "test-key"
-        MyProject.Forms.OptionsDataForm.TextBox2.Text = "test-secret"
+        EnterPreferencesKey()
         Click(Opened(MyProject.Forms.MainForm), "Button4")
         form = OpenForm(Of GetGeo.GetGeoForm)()
     End Sub

@@ -22,6 +22,12 @@ Public Module UiDriver
         Threading.Thread.CurrentThread.CurrentUICulture = New Globalization.CultureInfo("en-US")
     End Sub
 
+    ''' <summary>Types an API key and secret into Preferences, where the tools read them.</summary>
+    Public Sub EnterPreferencesKey()
+        GetGeo.My.MyProject.Forms.OptionsDataForm.TextBox1.Text = "test-key"
+        GetGeo.My.MyProject.Forms.OptionsDataForm.TextBox2.Text = "test-secret"
+    End Sub
+
     Public Function Find(Of T As Control)(owner As Control, name As String) As T
         Return CType(owner.Controls.Find(name, True).First(), T)
     End Function

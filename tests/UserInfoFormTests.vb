@@ -1,5 +1,4 @@
 Imports MySettings = GetGeo.My.MySettings
-Imports MyProject = GetGeo.My.MyProject
 
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
 Public Class UserInfoFormTests
@@ -9,8 +8,7 @@ Public Class UserInfoFormTests
     Public Sub OpenWithPreferencesKey()
         UiDriver.Reset()
         MySettings.Default.Reset()
-        MyProject.Forms.OptionsDataForm.TextBox1.Text = "test-key"
-        MyProject.Forms.OptionsDataForm.TextBox2.Text = "test-secret"
+        EnterPreferencesKey()
         form = Opened(New GetGeo.UserInfoForm)
     End Sub
 
