@@ -45,7 +45,8 @@ Partial Public Class MainForm
 		OptionsDataForm.Show()
 	End Sub
 
-	Private Sub Button3_Click_1(sender As Object, e As EventArgs)
-
+	Private Sub Button3_Click_1(sender As Object, e As EventArgs) Handles Button3.Click
+		Dim UserInfoForm1 As New UserInfoForm
+		UserInfoForm1.Show()
 	End Sub
 End Class

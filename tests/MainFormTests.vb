@@ -9,7 +9,7 @@ Public Class MainFormTests
     Public Sub MainFormOpensWithItsToolButtons()
         Dim main = Opened(GetGeo.My.MyProject.Forms.MainForm)
         StringAssert.StartsWith("Flickr API Tools", main.Text)
-        For Each caption In {"GetGeo Tool", "UserInfo Tool", "Clip Data", "Preferences"}
+        For Each caption In {"GetGeo Tool", "UserInfo Tool", "User Lookup", "Clip Data", "Preferences"}
             Assert.That(main.Controls.OfType(Of Button).Any(Function(b) b.Text = caption And b.Visible), caption)
         Next
     End Sub

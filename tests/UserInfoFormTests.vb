@@ -9,7 +9,8 @@ Public Class UserInfoFormTests
         UiDriver.Reset()
         MySettings.Default.Reset()
         EnterPreferencesKey()
-        form = Opened(New GetGeo.UserInfoForm)
+        Click(Opened(GetGeo.My.MyProject.Forms.MainForm), "Button3")
+        form = Opened(OpenForm(Of GetGeo.UserInfoForm)())
     End Sub
 
     <TearDown>
