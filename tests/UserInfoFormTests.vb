@@ -52,6 +52,23 @@ Public Class UserInfoFormTests
     End Sub
 
     <Test>
+    Public Sub QueryCountSavedOnAFirstStartKeepsTheGetGeoToolDefaults()
+        ' A first start has no user settings file yet: remove the one that was written last.
+        MySettings.Default.Save()
+        Dim settingsFolder = New DirectoryInfo(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData))
+        settingsFolder.GetFiles("user.config", SearchOption.AllDirectories).OrderBy(Function(f) f.LastWriteTimeUtc).Last().Delete()
+        MySettings.Default.Reload()
+        Box("UsernameBox").Text = "10007919@N01"
+        Click(form, "FindUserButton")
+        ' The next start reads the saved file back, and the GetGeo tool loads its default dates.
+        MySettings.Default.Reload()
+        Click(GetGeo.My.MyProject.Forms.MainForm, "Button4")
+        Dim tool = OpenForm(Of GetGeo.GetGeoForm)()
+        Assert.That(tool.min_taken_date.Value, [Is].EqualTo(#2000-01-01#))
+        tool.Close()
+    End Sub
+
+    <Test>
     Public Sub ImportedUsersAreExportedAsCsvUnderOutput()
         Dim input = Path.Combine(Application.StartupPath, "Input", "friends.txt")
         Directory.CreateDirectory(Path.GetDirectoryName(input))
