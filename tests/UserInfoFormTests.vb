@@ -10,7 +10,7 @@ Public Class UserInfoFormTests
         MySettings.Default.Reset()
         EnterPreferencesKey()
         Click(Opened(GetGeo.My.MyProject.Forms.MainForm), "Button3")
-        form = Opened(OpenForm(Of GetGeo.UserInfoForm)())
+        form = OpenForm(Of GetGeo.UserInfoForm)()
     End Sub
 
     <TearDown>
