@@ -191,6 +191,11 @@ Partial Public Class GetGeoForm
             Dim wtile_n As Double = 0
             Dim finished As Boolean = False
             Dim _tilesize As Single = Val(TextBox10.Text)
+            ' Without a tile size the grid below cannot be counted, so the batch stops here.
+            If _tilesize <= 0 Then
+                Outputtextbox.Text &= "Query aborted: the tile size must be greater than 0 km. Batch List NOT cleared (clear if necessary)." & vbNewLine
+                Exit Sub
+            End If
             '# tile counters:
             Dim _startwith As Integer = 1
             Dim tilex As Integer = 1
@@ -202,6 +207,7 @@ Partial Public Class GetGeoForm
 
             Dim _subquerycount As Integer = 0
             Dim _count_parts As Integer = 0
+            Dim _photos_written As Integer = 0
             Dim _start_loop As Integer = 1
             Dim tiley As Integer = 1
             Dim _resultsnoduplicates As Integer
@@ -298,12 +304,12 @@ Partial Public Class GetGeoForm
                 etile_n = longitude_n + ((_tilesize * 1000) / 88896) '#longitude
             End If
 
-            ' For a single item the prompt counts tiles from the start tile to the end of the
-            ' grid. With 30 tiles and start 12 it reports 19. Aborting here also clears
-            ' BatchQuery.
+            ' For a single item the prompt counts tiles from the start tile to the end tile, as
+            ' the loop below runs. With end tile 30 and start 12 it reports 19. Aborting here also
+            ' clears BatchQuery.
             If BatchQuery.Count = 1 Then
                 Dim a As Integer
-                a = MessageBox.Show(totaltiles_n + 1 - Val(TextBox11.Text) & " Tiles will be queried. Continue?", "GridQuery", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
+                a = MessageBox.Show(Val(TextBox12.Text) + 1 - Val(TextBox11.Text) & " Tiles will be queried. Continue?", "GridQuery", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
                 If a = 7 Or a = 2 Then
                     Outputtextbox.Text &= "Query aborted." & vbNewLine
                     BatchQuery.Clear()
@@ -320,6 +326,10 @@ Partial Public Class GetGeoForm
 
             ' Exit Try on cancel, and any exception leaving the loop, still run the Finally block,
             ' so the photos gathered so far and the log are written before control leaves.
+            ' One overlay for the current outline and one for the done tiles serve the whole item,
+            ' so each tile replaces the outline instead of stacking new overlays on the map.
+            Dim polyCurrentOv As New GMap.NET.WindowsForms.GMapOverlay(GMapControl1, "polyCurrentOv")
+            Dim polyDoneOv As New GMap.NET.WindowsForms.GMapOverlay(GMapControl1, "polyDoneOv")
             Try '#Whole loop must be in TRY-Catch block to allow cancelling anytime.
 
                 ' TextBox11 and TextBox12 give the first and last tile numbers; the loop variable
@@ -356,9 +366,6 @@ Partial Public Class GetGeoForm
                     ' clamped to 0.5°.
                     If etile_n > e_tile Then etile_n = e_tile
                     If ntile_n < c_tile Then ntile_n = c_tile
-                    Dim polyCurrentOv As New GMap.NET.WindowsForms.GMapOverlay(GMapControl1, "polyCurrentOv")
-                    Dim polyDoneOv As New GMap.NET.WindowsForms.GMapOverlay(GMapControl1, "polyDoneOv")
-
                     Dim f1 As New List(Of GMap.NET.PointLatLng)
                     ' From here on, queryFlickr and the drawing code read the current tile from
                     ' searchOptions.BoundaryBox.
@@ -445,6 +452,7 @@ Partial Public Class GetGeoForm
                             Next
                             _textEventFile.Flush()
                             _textEventFile.Close()
+                            _photos_written += _photoList.Count
                             _photoList.Clear()
                         End If
 
@@ -581,6 +589,7 @@ Partial Public Class GetGeoForm
                                         Next
                                         _textEventFile.Flush()
                                         _textEventFile.Close()
+                                        _photos_written += _photoList.Count
                                         _photoList.Clear()
                                     End If
 
@@ -719,9 +728,9 @@ Partial Public Class GetGeoForm
                 _gridCoordinates.Flush()
                 _gridCoordinates.Close()
 
-                ' Hours, Minutes and Seconds are the components of the elapsed span, so the hours
-                ' value runs from 0 to 23 and whole days are not shown.
-                Outputtextbox.Text &= "Finished at " & DateTime.Now.ToString & " (" & DateTime.Now.Subtract(startDateTime).Hours.ToString & " hours, " & DateTime.Now.Subtract(startDateTime).Minutes.ToString & " minutes and " & DateTime.Now.Subtract(startDateTime).Seconds.ToString & " seconds)" & vbNewLine
+                ' The hours are the whole hours of the elapsed span, days included; Minutes and
+                ' Seconds are its components.
+                Outputtextbox.Text &= "Finished at " & DateTime.Now.ToString & " (" & Math.Floor(DateTime.Now.Subtract(startDateTime).TotalHours).ToString & " hours, " & DateTime.Now.Subtract(startDateTime).Minutes.ToString & " minutes and " & DateTime.Now.Subtract(startDateTime).Seconds.ToString & " seconds)" & vbNewLine
 
                 Outputtextbox.Text &= "Writing log.txt" & vbNewLine
                 ' log.txt records the settings as they stood in the controls, followed by a copy
@@ -768,12 +777,12 @@ Partial Public Class GetGeoForm
                 _ProfileEventFile.WriteLine("top-right: " & n_tile & ", " & e_tile)
                 _ProfileEventFile.WriteLine("Tilesize: " & _tilesize)
                 _ProfileEventFile.WriteLine("Total number of tiles: " & totaltiles_n)
-                _ProfileEventFile.WriteLine("Processed number of tiles: " & _start_loop)
+                _ProfileEventFile.WriteLine("Processed number of tiles: " & _start_loop - Val(TextBox11.Text))
                 _ProfileEventFile.WriteLine("")
                 _ProfileEventFile.WriteLine("Search log")
-                ' Earlier parts were cleared after writing, so this count covers only the photos
-                ' in the final part.
-                _ProfileEventFile.WriteLine("Total photos found: " & _photoList.Count)
+                ' Earlier parts were cleared after writing, so their photos are counted in
+                ' _photos_written.
+                _ProfileEventFile.WriteLine("Total photos found: " & _photos_written + _photoList.Count)
                 Dim lines() As String = Split(Outputtextbox.Text, vbLf)
                 For q As Integer = 0 To UBound(lines)
                     _ProfileEventFile.WriteLine(lines(q))

@@ -163,11 +163,16 @@ Run_Loop:
                     Threading.Thread.Sleep(900000)
                     GoTo Run_Loop
                 Else
-                    ' Any other status code is retried every two seconds with no upper bound on
-                    ' attempts.
-                    Outputtextbox.Text &= "General WebException occured: " & response.StatusCode.ToString & " - " & x.Message.ToString & "Repeating query in 2 Seconds.." & vbCrLf
-                    Threading.Thread.Sleep(2000)
-                    GoTo Run_Loop
+                    ' Any other status code is retried three times, two seconds apart; then the
+                    ' call returns as for any other error.
+                    If counts < 3 Then
+                        counts = counts + 1
+                        Outputtextbox.Text &= "General WebException occured: " & response.StatusCode.ToString & " - " & x.Message.ToString & "Repeating query in 2 Seconds.." & vbCrLf
+                        Threading.Thread.Sleep(2000)
+                        GoTo Run_Loop
+                    End If
+                    Outputtextbox.Text &= "Error occured: " & x.Message & vbCrLf
+                    Exit Sub
                 End If
             Else
                 ' Without a response, three silent retries two seconds apart are made before the
@@ -370,8 +375,9 @@ Run_Loop:
 
         ' Adds the batch to the overall result even when it is empty.
         allPhotos_sich.AddRange(myPhotos)
-        ' A reported total of 250 or fewer is treated as the final batch, so the query ends here.
-        If total <= 250 Then
+        ' A reported total that fits on one page is treated as the final batch, so the query ends
+        ' here.
+        If total <= perpage Then
             ExitQuery = True
             Outputtextbox.Text &= vbCrLf
             Exit Sub
@@ -395,9 +401,9 @@ Run_Loop:
         Dim go As Boolean
         go = True
 
-        ' querytime stores the day of the month (DateInterval.Day), so a new day is detected only
-        ' when that number differs from the stored one.
-        If My.Settings.querytime = DatePart(DateInterval.Day, Date.Today, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) Then
+        ' querytime stores today's day number (the whole OLE Automation date), so any new day,
+        ' also the same day of a later month, differs from the stored one.
+        If My.Settings.querytime = CInt(Date.Today.ToOADate) Then
             ' More queries today than the set limit
             If My.Settings.queries > Val(TextBox13.Text) Then
                 If Not CheckBox25.Checked Then
@@ -427,7 +433,7 @@ Run_Loop:
             End If
         Else
             ' Reset counter to 0 since we're on a new day
-            My.Settings.querytime = DatePart(DateInterval.Day, Date.Today, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
+            My.Settings.querytime = CInt(Date.Today.ToOADate)
             My.Settings.queries = 0
             go = True
         End If
@@ -442,32 +448,32 @@ Run_Loop:
     End Function
 
     ''' <summary>
-    ''' Draws a gray border around the clip area. Height is reduced by one so the bottom edge stays
-    ''' inside the area; on a full repaint the clip area is the whole panel. The same body is
-    ''' repeated for each panel below.
+    ''' Draws a gray border around the whole panel, whatever part of it is repainted. Height is
+    ''' reduced by one so the bottom edge stays inside the panel. The same body is repeated for each
+    ''' panel below.
     ''' </summary>
     Private Sub Panel2_Paint(sender As Object, e As PaintEventArgs) Handles Panel2.Paint
-        e.Graphics.DrawRectangle(Pens.Gray, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height - 1)
+        e.Graphics.DrawRectangle(Pens.Gray, Panel2.ClientRectangle.Left, Panel2.ClientRectangle.Top, Panel2.ClientRectangle.Width, Panel2.ClientRectangle.Height - 1)
     End Sub
 
     Private Sub Panel3_Paint(sender As Object, e As PaintEventArgs) Handles Panel3.Paint
-        e.Graphics.DrawRectangle(Pens.Gray, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height - 1)
+        e.Graphics.DrawRectangle(Pens.Gray, Panel3.ClientRectangle.Left, Panel3.ClientRectangle.Top, Panel3.ClientRectangle.Width, Panel3.ClientRectangle.Height - 1)
     End Sub
 
     Private Sub Panel1_Paint(sender As Object, e As PaintEventArgs) Handles Panel1.Paint
-        e.Graphics.DrawRectangle(Pens.Gray, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height - 1)
+        e.Graphics.DrawRectangle(Pens.Gray, Panel1.ClientRectangle.Left, Panel1.ClientRectangle.Top, Panel1.ClientRectangle.Width, Panel1.ClientRectangle.Height - 1)
     End Sub
 
     Private Sub Panel4_Paint(sender As Object, e As PaintEventArgs) Handles Panel4.Paint
-        e.Graphics.DrawRectangle(Pens.Gray, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height - 1)
+        e.Graphics.DrawRectangle(Pens.Gray, Panel4.ClientRectangle.Left, Panel4.ClientRectangle.Top, Panel4.ClientRectangle.Width, Panel4.ClientRectangle.Height - 1)
     End Sub
 
     Private Sub Panel6_Paint(sender As Object, e As PaintEventArgs) Handles Panel6.Paint
-        e.Graphics.DrawRectangle(Pens.Gray, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height - 1)
+        e.Graphics.DrawRectangle(Pens.Gray, Panel6.ClientRectangle.Left, Panel6.ClientRectangle.Top, Panel6.ClientRectangle.Width, Panel6.ClientRectangle.Height - 1)
     End Sub
 
     Private Sub Panel5_Paint(sender As Object, e As PaintEventArgs) Handles Panel5.Paint
-        e.Graphics.DrawRectangle(Pens.Gray, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height - 1)
+        e.Graphics.DrawRectangle(Pens.Gray, Panel5.ClientRectangle.Left, Panel5.ClientRectangle.Top, Panel5.ClientRectangle.Width, Panel5.ClientRectangle.Height - 1)
     End Sub
 
     ''' <summary>
@@ -531,7 +537,8 @@ Run_Loop:
             Dim width As Double
             Dim length As Double
             ' CType on text throws InvalidCastException when a field is empty or not numeric, so
-            ' the fields must hold numbers before this runs.
+            ' the box is computed only once all four fields hold numbers.
+            If Not (IsNumeric(latitude.Text) And IsNumeric(longtitude.Text) And IsNumeric(TextBox7.Text) And IsNumeric(TextBox8.Text)) Then Exit Sub
             clat = CType(latitude.Text, Double)
             clong = CType(longtitude.Text, Double)
             width = CType(TextBox7.Text, Double)
@@ -547,7 +554,7 @@ Run_Loop:
             ' times the latitude figure), whatever the latitude. Length 2 gives 1000 / 88896 ≈
             ' 0.01125 degrees each side.
             lowlong = clong - ((length / 2) * 1000 / 88896)
-            lowlong = Math.Min(lowlong, 180)
+            lowlong = Math.Max(lowlong, -180)
             highlong = clong + ((length / 2) * 1000 / 88896)
             highlong = Math.Min(highlong, 180)
             ' Output mapping: TextBox6 and TextBox5 get the low and high latitude, TextBox3 and

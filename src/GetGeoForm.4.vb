@@ -57,7 +57,7 @@ Partial Public Class GetGeoForm
             ' Longitude uses a fixed 88896 m per degree whatever the latitude, so a 10 km width
             ' gives 5000/88896 ≈ 0.056° either side.
             latbbmin = lngbb - tilewidth / 2 * 1000 / 88896
-            If latbbmin > 180 Then latbbmin = 180
+            If latbbmin < -180 Then latbbmin = -180
             latbbmax = lngbb + tilewidth / 2 * 1000 / 88896
             If latbbmax > 180 Then latbbmax = 180
         Else
@@ -110,6 +110,8 @@ Partial Public Class GetGeoForm
         GMapControl1.ZoomAndCenterMarkers(polyOverlay.Id)
 
         tilelength = CSng(Val(TextBox10.Text))
+        ' Without a tile size there are no tiles to count or draw; only the area is shown.
+        If tilelength <= 0 Then Exit Sub
 
         'distances in km
 
@@ -409,9 +411,8 @@ Partial Public Class GetGeoForm
         My.Settings.lng = longtitude.Text
         My.Settings.perpage = per_page.Text
         My.Settings.sort = sort.Text
-        ' CInt throws on text that is not numeric, and the exception stops the method before
-        ' My.Settings.Save runs.
-        My.Settings.maxquery = CInt(TextBox9.Text) 'query amount
+        ' CInt throws on text that is not numeric, so such text leaves the saved amount as it was.
+        If IsNumeric(TextBox9.Text) Then My.Settings.maxquery = CInt(TextBox9.Text) 'query amount
         My.Settings.queryname = TextBox1.Text
         My.Settings.tilesize = TextBox10.Text
         My.Settings.subgrid = CheckBox24.Checked

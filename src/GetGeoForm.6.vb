@@ -85,10 +85,10 @@ Partial Public Class GetGeoForm
 							CheckBox23.Checked = True
 						End If
 					End If
-					' Centre of the area: with leftlong 10 and rightlong 20 this gives 10 + |20 -
-					' 10| / 2 = 15, and the Double is turned into text implicitly.
-					longtitude.Text = sc.area.leftlong + (Math.Abs(Math.Abs(sc.area.rightlong) - Math.Abs(sc.area.leftlong)) / 2)
-					latitude.Text = sc.area.bottomlat + (Math.Abs(Math.Abs(sc.area.toplat) - Math.Abs(sc.area.bottomlat)) / 2)
+					' Centre of the area: with leftlong -10 and rightlong 20 this gives -10 + |20 -
+					' -10| / 2 = 5, and the Double is turned into text implicitly.
+					longtitude.Text = sc.area.leftlong + (Math.Abs(sc.area.rightlong - sc.area.leftlong) / 2)
+					latitude.Text = sc.area.bottomlat + (Math.Abs(sc.area.toplat - sc.area.bottomlat) / 2)
 
 					RaiseEvent updatemap(Button4, EventArgs.Empty)
 					Exit For

@@ -12,15 +12,15 @@ Public Class PopedCotainer
     End Sub
     <System.Security.Permissions.UIPermission(Security.Permissions.SecurityAction.LinkDemand, Window:=Security.Permissions.UIPermissionWindow.AllWindows)> _
     Protected Overrides Function ProcessDialogKey(keyData As System.Windows.Forms.Keys) As Boolean
-        ' Keys are tested as bit masks against keyData, which combines the key code with modifier
-        ' flags.
+        ' keyData combines the key code with modifier flags: the Alt flag is tested as a bit mask,
+        ' and the key itself is compared with the key code part alone.
         If (keyData And Keys.Alt) = Keys.Alt Then
-            If (keyData And Keys.F4) = Keys.F4 Then
+            If (keyData And Keys.KeyCode) = Keys.F4 Then
                 Me.Parent.Hide()
                 Return True
             End If
         End If
-        If (keyData And Keys.Enter) = Keys.Enter Then
+        If (keyData And Keys.KeyCode) = Keys.Enter Then
             If TypeOf Me.ActiveControl Is Button Then
                 CType(Me.ActiveControl, Button).PerformClick()
                 ' Returning True marks the key as handled, so the base class does not process it

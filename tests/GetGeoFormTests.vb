@@ -57,6 +57,24 @@ Public Class GetGeoFormTests
         ' The outline starts and ends at the north-west corner of the box.
         Assert.That(grid(0).Points(0).Lat, [Is].EqualTo(Val(Box("TextBox5").Text)).Within(0.000001))
         Assert.That(grid(0).Points(0).Lng, [Is].EqualTo(Val(Box("TextBox3").Text)).Within(0.000001))
+
+        ' Without a tile size only the area is drawn, and the tile count is left as it was.
+        Dim tileSize = Box("TextBox10").Text
+        Box("TextBox10").Text = ""
+        Click(form, "Button5")
+        Assert.That(form.GMapControl1.Overlays.Select(Function(o) o.Id), [Is].EqualTo({"OverlayOne"}))
+        Assert.That(Box("TextBox12").Text, [Is].EqualTo("4"))
+        ' Closing validates the field, which asks for a size again.
+        Box("TextBox10").Text = tileSize
+    End Sub
+
+    <Test>
+    Public Sub BoxFollowsTheCentreOnlyWhileItIsANumber()
+        form.latitude.Text = ""
+        form.latitude.Text = "-"
+        form.latitude.Text = "-10"
+        Assert.That(Val(Box("TextBox6").Text), [Is].EqualTo(-10 - 5000 / 111120).Within(0.000001))
+        Assert.That(Val(Box("TextBox5").Text), [Is].EqualTo(-10 + 5000 / 111120).Within(0.000001))
     End Sub
 
     <Test>
@@ -111,7 +129,7 @@ Public Class GetGeoFormTests
 
     <Test>
     Public Sub DailyApiCallLimitAsksToResetOrStops()
-        MySettings.Default.querytime = Date.Today.Day
+        MySettings.Default.querytime = CInt(Date.Today.ToOADate)
         MySettings.Default.queries = 10
         Box("TextBox13").Text = "5"
         form.TextBox1.Text = "Limit"
@@ -198,6 +216,18 @@ Public Class GetGeoFormTests
         MenuClick(menu, "Clear List")
         Assert.That(menu.Items, [Is].Empty)
         Assert.That(GetGeo.GetGeoForm.BatchQuery, [Is].Empty)
+
+        ' An area across the prime meridian and the equator loads back centred on it.
+        form.latitude.Text = "0"
+        form.longtitude.Text = "0"
+        form.TextBox1.Text = "Null Island"
+        Answer("OK")
+        MouseClick(add)
+        form.latitude.Text = "5"
+        form.longtitude.Text = "5"
+        MenuClick(menu, "Null Island")
+        Assert.That(Val(form.latitude.Text), [Is].EqualTo(0).Within(0.000001))
+        Assert.That(Val(form.longtitude.Text), [Is].EqualTo(0).Within(0.000001))
     End Sub
 
     <Test>
@@ -227,9 +257,12 @@ Public Class GetGeoFormTests
         form.TextBox1.Text = "Closed"
         form.radius.Text = "7"
         Box("TextBox7").Text = "12"
+        Box("TextBox9").Text = ""
         form.Close()
-        ' In box mode the box size is saved and the radius is not.
+        ' In box mode the box size is saved and the radius is not; an empty query amount keeps
+        ' the saved one.
         Assert.That(MySettings.Default.queryname, [Is].EqualTo("Closed"))
+        Assert.That(MySettings.Default.maxquery, [Is].EqualTo(4000))
         Assert.That(MySettings.Default.bboxwidth, [Is].EqualTo("12"))
         Assert.That(MySettings.Default.radius, [Is].Not.EqualTo("7"))
     End Sub

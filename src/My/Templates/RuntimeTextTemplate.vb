@@ -172,7 +172,7 @@ Public Class RuntimeTextTemplate1Base
     '/ Increase the indent
     '/ </summary>
     Public Sub PushIndent(ByVal indent As String)
-        If (indent = Nothing) Then
+        If (indent Is Nothing) Then
             Throw New ArgumentNullException("indent")
         End If
         Me.currentIndentField = (Me.currentIndentField + indent)
