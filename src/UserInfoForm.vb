@@ -118,8 +118,8 @@ Public Class UserInfoForm
     End Sub
 
     ''' <summary>
-    ''' querytime holds only the day of the month (1 to 31), so the counter is reset whenever that
-    ''' number changes. On the same day, once the stored count exceeds TextBox5 (default 1500), the
+    ''' querytime holds today's day number (the whole OLE Automation date), so the counter is reset
+    ''' on every new day. On the same day, once the stored count exceeds TextBox5 (default 1500), the
     ''' UI thread sleeps TextBox4 minutes (default 15, i.e. 900000 ms) and the count restarts. The
     ''' count is then incremented, shown in Label46 and saved, so it persists across restarts.
     ''' </summary>
@@ -127,7 +127,7 @@ Public Class UserInfoForm
 
         countqueries = True
 
-        If My.Settings.querytime = DatePart(DateInterval.Day, DateTime.Today) Then
+        If My.Settings.querytime = CInt(DateTime.Today.ToOADate) Then
             If My.Settings.queries > Val(TextBox5.Text) Then
                 ' Val reads the leading number of the text, so an empty box gives 0 and no wait.
                 Thread.Sleep(CInt(Val(TextBox4.Text) * 60000))
@@ -135,7 +135,7 @@ Public Class UserInfoForm
                 countqueries = True
             End If
         Else
-            My.Settings.querytime = DatePart(DateInterval.Day, DateTime.Today)
+            My.Settings.querytime = CInt(DateTime.Today.ToOADate)
             My.Settings.queries = 0
             countqueries = True
         End If
@@ -152,6 +152,11 @@ Public Class UserInfoForm
     Private Sub FindUserButton_Click(sender As Object, e As EventArgs) Handles FindUserButton.Click
         Dim ApiKeyn As String = OptionsDataForm.TextBox1.Text
         Dim ApiSecretn As String = OptionsDataForm.TextBox2.Text
+        ' A key typed on this form is used in place of the Preferences key.
+        If ApiKey.Text <> "" Then
+            ApiKeyn = ApiKey.Text
+            ApiSecretn = TextBox6.Text
+        End If
         Dim f As New Flickr(ApiKeyn, ApiSecretn)
         Dim userID As String = Nothing
 
@@ -271,6 +276,11 @@ repeat:
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Dim ApiKeyn As String = OptionsDataForm.TextBox1.Text
         Dim ApiSecretn As String = OptionsDataForm.TextBox2.Text
+        ' A key typed on this form is used in place of the Preferences key.
+        If ApiKey.Text <> "" Then
+            ApiKeyn = ApiKey.Text
+            ApiSecretn = TextBox6.Text
+        End If
         Dim f As New Flickr(ApiKeyn, ApiSecretn)
         Dim userID As String
         Dim Person As Person = Nothing
@@ -282,6 +292,9 @@ repeat:
         Dim waittimeout As Integer = 2
         Dim timeout As Boolean = False
         Dim resultdir As String = TextBox3.Text
+        If Not IO.Directory.Exists(AppPath & "Output") Then
+            IO.Directory.CreateDirectory(AppPath & "Output")
+        End If
 
         For userNum As Integer = Convert.ToInt32(TextBox1.Text) To Convert.ToInt32(TextBox2.Text)
             username = UserNameArray(userNum)
@@ -347,8 +360,8 @@ repeat:
                     OutputTextbox.Text = OutputTextbox.Text & "RealName: " & Person.RealName & vbCrLf
                     OutputTextbox.Text = OutputTextbox.Text & "Location: " & Person.Location & vbCrLf
                     OutputTextbox.Text = OutputTextbox.Text & "FirstTakenDate: " & Person.PhotosSummary.FirstTakenDate & vbCrLf
-                    OutputTextbox.Text = OutputTextbox.Text & "Number of photos: " & Person.PhotosSummary.PhotoCount
-                    OutputTextbox.Text = OutputTextbox.Text & "Number of views: " & Person.PhotosSummary.Views
+                    OutputTextbox.Text = OutputTextbox.Text & "Number of photos: " & Person.PhotosSummary.PhotoCount & vbCrLf
+                    OutputTextbox.Text = OutputTextbox.Text & "Number of views: " & Person.PhotosSummary.Views & vbCrLf
 
                     If countqueries(run, runs) = False Then
                         MsgBox("Exit")
@@ -365,9 +378,10 @@ repeat:
                     timeout = True
                     GoTo skip
                 Catch ex As Exception
+                    ' The profiles gathered so far are still written to the file.
                     OutputTextbox.Text &= "Error occured: " & ex.ToString
                     timeout = True
-                    Exit Sub
+                    GoTo writefile
                 End Try
                 Exit While
             End While
@@ -382,55 +396,62 @@ repeat:
             If userNum Mod 500 = 0 Then
                 Dim outfile As System.IO.TextWriter
                 outfile = System.IO.File.CreateText(AppPath & "Output\" & resultdir & ".txt")
-                outfile.WriteLine("ID,UserName,UserID,RealName,Gender,Pro,Location,Description,DateFirstTaken,Photos,Views")
-                Dim i As Integer = 0
-                For Each userdetails As Person In PersonList
-                    i += 1
-                    description = Nothing
-                    ' Descriptions are cut to 250 characters and CR/LF is removed, so each record
-                    ' stays on one line.
-                    If userdetails.Description.Length > 250 Then
-                        description = userdetails.Description.Substring(0, 250)
-                    Else
-                        description = userdetails.Description
-                    End If
-                    description = Replace(Replace(description, vbCr, ""), vbLf, "")
+                Try
+                    outfile.WriteLine("ID,UserName,UserID,RealName,Gender,Pro,Location,Description,DateFirstTaken,Photos,Views")
+                    Dim i As Integer = 0
+                    For Each userdetails As Person In PersonList
+                        i += 1
+                        description = Nothing
+                        ' Descriptions are cut to 250 characters and CR/LF is removed, so each record
+                        ' stays on one line.
+                        If userdetails.Description.Length > 250 Then
+                            description = userdetails.Description.Substring(0, 250)
+                        Else
+                            description = userdetails.Description
+                        End If
+                        description = Replace(Replace(description, vbCr, ""), vbLf, "")
 
-                    ' Commas in the name fields become semicolons and double quotes become spaces.
-                    ' Location and Description are wrapped in quotes with their inner quotes
-                    ' replaced, so embedded commas do not split fields.
-                    Dim output() As String = {i, ",", Replace(Replace(userdetails.UserName, ",", ";"), Chr(34), " "), ",", Replace(Replace(userdetails.UserId, ",", ";"), Chr(34), " "), ",", Replace(Replace(userdetails.RealName, ",", ";"), Chr(34), " "), ",", userdetails.Gender, ",", userdetails.IsPro, ",", Chr(34), Replace(Replace(userdetails.Location, Chr(34), " "), Chr(34), " "), Chr(34), ",", Chr(34), Replace(description, Chr(34), " "), Chr(34), ",", userdetails.PhotosSummary.FirstTakenDate, ",", userdetails.PhotosSummary.PhotoCount, ",", userdetails.PhotosSummary.Views}
-                    outfile.WriteLine(String.Concat(output))
-                Next
-                outfile.Flush()
-                outfile.Close()
+                        ' Commas in the name fields become semicolons and double quotes become spaces.
+                        ' Location and Description are wrapped in quotes with their inner quotes
+                        ' replaced, so embedded commas do not split fields.
+                        Dim output() As String = {i, ",", Replace(Replace(userdetails.UserName, ",", ";"), Chr(34), " "), ",", Replace(Replace(userdetails.UserId, ",", ";"), Chr(34), " "), ",", Replace(Replace(userdetails.RealName, ",", ";"), Chr(34), " "), ",", userdetails.Gender, ",", userdetails.IsPro, ",", Chr(34), Replace(Replace(userdetails.Location, Chr(34), " "), Chr(34), " "), Chr(34), ",", Chr(34), Replace(description, Chr(34), " "), Chr(34), ",", userdetails.PhotosSummary.FirstTakenDate, ",", userdetails.PhotosSummary.PhotoCount, ",", userdetails.PhotosSummary.Views}
+                        outfile.WriteLine(String.Concat(output))
+                    Next
+                    outfile.Flush()
+                Finally
+                    outfile.Close()
+                End Try
             End If
 skip:
         Next
 
+writefile:
         ' Write file
         Dim outfile2 As System.IO.TextWriter
         ' The final write replaces the file with the complete list.
         outfile2 = System.IO.File.CreateText(AppPath & "Output\" & resultdir & ".txt")
-        outfile2.WriteLine("ID,UserName,UserID,RealName,Gender,Pro,Location,Description,DateFirstTaken,Photos,Views")
-        Dim ii As Integer = 0
-        For Each userdetails As Person In PersonList
-            ii += 1
-            description = Nothing
-            If userdetails.Description.Length > 250 Then
-                description = userdetails.Description.Substring(0, 250)
-            Else
-                description = userdetails.Description
-            End If
-            description = Replace(Replace(description, vbCr, ""), vbLf, "")
+        Try
+            outfile2.WriteLine("ID,UserName,UserID,RealName,Gender,Pro,Location,Description,DateFirstTaken,Photos,Views")
+            Dim ii As Integer = 0
+            For Each userdetails As Person In PersonList
+                ii += 1
+                description = Nothing
+                If userdetails.Description.Length > 250 Then
+                    description = userdetails.Description.Substring(0, 250)
+                Else
+                    description = userdetails.Description
+                End If
+                description = Replace(Replace(description, vbCr, ""), vbLf, "")
 
-            ' Unlike the write every 500 users, this line replaces only commas in UserName, UserId
-            ' and RealName; their double quotes are kept.
-            Dim output() As String = {ii, ",", Replace(userdetails.UserName, ",", ";"), ",", Replace(userdetails.UserId, ",", ";"), ",", Replace(userdetails.RealName, ",", ";"), ",", userdetails.Gender, ",", userdetails.IsPro, ",", Chr(34), Replace(userdetails.Location, Chr(34), " "), Chr(34), ",", Chr(34), Replace(description, Chr(34), " "), Chr(34), ",", userdetails.PhotosSummary.FirstTakenDate, ",", userdetails.PhotosSummary.PhotoCount, ",", userdetails.PhotosSummary.Views}
-            outfile2.WriteLine(String.Concat(output))
-        Next
-        outfile2.Flush()
-        outfile2.Close()
+                ' Unlike the write every 500 users, this line replaces only commas in UserName, UserId
+                ' and RealName; their double quotes are kept.
+                Dim output() As String = {ii, ",", Replace(userdetails.UserName, ",", ";"), ",", Replace(userdetails.UserId, ",", ";"), ",", Replace(userdetails.RealName, ",", ";"), ",", userdetails.Gender, ",", userdetails.IsPro, ",", Chr(34), Replace(userdetails.Location, Chr(34), " "), Chr(34), ",", Chr(34), Replace(description, Chr(34), " "), Chr(34), ",", userdetails.PhotosSummary.FirstTakenDate, ",", userdetails.PhotosSummary.PhotoCount, ",", userdetails.PhotosSummary.Views}
+                outfile2.WriteLine(String.Concat(output))
+            Next
+            outfile2.Flush()
+        Finally
+            outfile2.Close()
+        End Try
 
         ' Not-found users are reported as a count after the file is written.
         If UsersnotFound > 0 Then

@@ -68,13 +68,18 @@ Public Class UserInfoFormTests
         tool.Close()
     End Sub
 
-    <Test>
-    Public Sub ImportedUsersAreExportedAsCsvUnderOutput()
+    Private Sub Import(ParamArray users() As String)
         Dim input = Path.Combine(Application.StartupPath, "Input", "friends.txt")
         Directory.CreateDirectory(Path.GetDirectoryName(input))
-        File.WriteAllLines(input, {"Username", "annameier0", "nosuchuser", "benschmid1"})
+        File.WriteAllLines(input, {"Username"}.Concat(users))
         Answer(input)
         Click(form, "SimpleSearchButton1")
+        RadioButton(form, "RadioButton1").Checked = True
+    End Sub
+
+    <Test>
+    Public Sub ImportedUsersAreExportedAsCsvUnderOutput()
+        Import("annameier0", "nosuchuser", "benschmid1")
         Assert.That({Box("TextBox1").Text, Box("TextBox2").Text, Box("TextBox3").Text}, [Is].EqualTo({"1", "3", "friends_Users"}))
 
         ' Without a key of its own the form caps a range at 500 users.
@@ -84,7 +89,12 @@ Public Class UserInfoFormTests
         Assert.That(Box("TextBox2").Text, [Is].EqualTo("500"))
         Box("TextBox2").Text = "3"
 
-        RadioButton(form, "RadioButton1").Checked = True
+        ' A key typed on the form serves in place of Preferences; the Output folder is made anew.
+        GetGeo.My.MyProject.Forms.OptionsDataForm.TextBox1.Text = ""
+        Box("ApiKey").Text = "own-key"
+        Box("TextBox6").Text = "own-secret"
+        Dim outputFolder = Path.Combine(Application.StartupPath, "Output")
+        If Directory.Exists(outputFolder) Then Directory.Delete(outputFolder, True)
         Click(form, "Button1")
         Dim lines = File.ReadAllLines(Path.Combine(Application.StartupPath, "Output", "friends_Users.txt"))
         Assert.That(lines(0), [Is].EqualTo("ID,UserName,UserID,RealName,Gender,Pro,Location,Description,DateFirstTaken,Photos,Views"))
@@ -94,5 +104,20 @@ Public Class UserInfoFormTests
         Assert.That(lines.Length, [Is].EqualTo(3))
         StringAssert.Contains("1 Users not found.", Output())
         StringAssert.EndsWith("All Done.", Output())
+    End Sub
+
+    <Test>
+    Public Sub AnExportStoppedByAnErrorStillWritesTheProfilesGathered()
+        Import("annameier0", "nosuchuser", "benschmid1")
+        ' A negative wait makes the pause at the daily threshold fail during the third user.
+        MySettings.Default.querytime = CInt(Date.Today.ToOADate)
+        MySettings.Default.queries = 0
+        Box("TextBox5").Text = "2"
+        Box("TextBox4").Text = "-1"
+        Click(form, "Button1")
+        StringAssert.Contains("Error occured: System.ArgumentOutOfRangeException", Output())
+        Dim lines = File.ReadAllLines(Path.Combine(Application.StartupPath, "Output", "friends_Users.txt"))
+        Assert.That(lines.Length, [Is].EqualTo(2))
+        StringAssert.StartsWith("1,annameier0,", lines(1))
     End Sub
 End Class
