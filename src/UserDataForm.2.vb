@@ -110,7 +110,7 @@ Partial Public Class UserDataForm
         End If
 
         If resultcaseList(2) + resultcaseList(3) + resultcaseList(5) <> 0 Then
-            Label93.Text = (resultcaseList(2) + resultcaseList(3) + resultcaseList(5)).ToString("N0") & " (" & Math.Round((resultcaseList(2) + resultcaseList(3) + resultcaseList(5)) / ((resultcaseList(1) + resultcaseList(2) + resultcaseList(3) + resultcaseList(3)) / 100), 0) & "%)"
+            Label93.Text = (resultcaseList(2) + resultcaseList(3) + resultcaseList(5)).ToString("N0") & " (" & Math.Round((resultcaseList(2) + resultcaseList(3) + resultcaseList(5)) / ((resultcaseList(1) + resultcaseList(2) + resultcaseList(3) + resultcaseList(5)) / 100), 0) & "%)"
         Else
             Label93.Text = "0"
         End If
@@ -302,7 +302,6 @@ Partial Public Class UserDataForm
             userIDCol += 1
         Next
 
-        ' The reader is closed only on this path.
         If locationsColFound = True AndAlso userIDColFound = True Then
             'go on!
 
@@ -343,10 +342,10 @@ Partial Public Class UserDataForm
                                 UserLocationDict(stUserIDTEST) = strLocation
                                 UserLocationDict_New(stUserIDTEST) = strLocation
                                 ' This can add IDs that were not in the index before, and it
-                                ' overwrites any earlier status, including 4.
-                                IndexDict(stUserIDTEST) = 2
+                                ' overwrites any earlier status but 4, which is kept.
+                                If Not IndexDict.ContainsKey(stUserIDTEST) OrElse IndexDict(stUserIDTEST) <> 4 Then IndexDict(stUserIDTEST) = 2
 
-                            Else
+                            ElseIf Not IndexDict.ContainsKey(stUserIDTEST) OrElse IndexDict(stUserIDTEST) <> 4 Then
                                 IndexDict(stUserIDTEST) = 1
                             End If
 
@@ -359,11 +358,10 @@ Partial Public Class UserDataForm
 
             End While
 
-            sr_DataInput.Close()
-
         Else
             MsgBox(strPathName.Substring(strPathName.LastIndexOf("\") + 1) & ": No Column 'Location' and/or 'UserID' found in file. Make sure first line contains column headers and data is comma-delimited.")
         End If
+        sr_DataInput.Close()
 
         ' This counts new users, not locations.
         Return newUserIDs
@@ -510,11 +508,10 @@ Partial Public Class UserDataForm
 
             End While
 
-            sr_DataInput.Close()
-
         Else
             MsgBox(strPathName.Substring(strPathName.LastIndexOf("\") + 1) & ": No Column 'Latitude' and/or 'Longitude' and/or 'name' found in file. Make sure first line contains column headers and data is comma-delimited.")
         End If
+        sr_DataInput.Close()
 
         Return newGeocodes
 
@@ -566,13 +563,15 @@ Partial Public Class UserDataForm
 
     ''' <summary>
     ''' The remaining count comes from updateResultcaseList, which runs before read_UserData, so it
-    ''' reflects the index as it was before this read.
+    ''' reflects the index as it was before this read. The users loaded by a photo import are
+    ''' cleared first, as the rebuild does, so that the read does not skip them.
     ''' </summary>
     Private Sub Button9_Click(sender As Object, e As EventArgs) Handles Button9.Click
 
         If Not index_loaded Then loadIndex()
 
         updateResultcaseList()
+        LoadedUserIDs.Clear()
         read_UserData()
 
         Label15.Text = "Remaining: " & resultcaseList(0).ToString("N0")
@@ -777,11 +776,10 @@ Partial Public Class UserDataForm
 
             End While
 
-            sr_DataInput.Close()
-
         Else
             MsgBox(strPathName.Substring(strPathName.LastIndexOf("\") + 1) & ": No Column 'UserID' found in file. Make sure first line contains column headers and data is comma-delimited.")
         End If
+        sr_DataInput.Close()
 
         Return newUserIDs
 
@@ -816,13 +814,13 @@ Partial Public Class UserDataForm
         For Each strFilePath As String In allFilePaths
 
             If IO.Path.GetFileName(strFilePath).Substring(0, 4) = "000M" Then
-                rewrite_OldUserData(strFilePath, True)
+                loadedLocations += rewrite_OldUserData(strFilePath, True)
             ElseIf IO.Path.GetFileName(strFilePath).Substring(0, 4) = "000N" Then
-                rewrite_OldUserData(strFilePath, False)
+                loadedLocations += rewrite_OldUserData(strFilePath, False)
             End If
 
-            Label14.Text = "Added: " & loadedLocations.ToString("N0")
-            Label98.Text = "Loaded: " & LoadedUserLocations.Count.ToString("N0")
+            Label99.Text = "Added: " & loadedLocations.ToString("N0")
+            Label100.Text = "Loaded: " & LoadedUserLocations.Count.ToString("N0")
             Me.Refresh()
 
         Next

@@ -44,9 +44,9 @@ Partial Public Class UserDataForm
         AllTextFileValues = ""
         Dim RecordsWritten As Integer = 0
 
-        ' The output goes in the same folder, named by turning every 000M_ or 000N_ in the title
-        ' into 000R_, so 000M_Trip.txt becomes 000R_Trip.txt.
-        Dim outputFile As StreamWriter = New StreamWriter(tmpDTGPath & "\" & (Replace(Replace(outputFileTitle, "000M_", "000R_", 1, -1, CompareMethod.Binary), "000N_", "000R_", 1, -1, CompareMethod.Binary)))
+        ' The output goes in the same folder, named by turning the leading 000M or 000N of the
+        ' title into 000R, so 000M_Trip.txt becomes 000R_Trip.txt.
+        Dim outputFile As StreamWriter = New StreamWriter(tmpDTGPath & "\" & "000R" & IO.Path.GetFileName(outputFileTitle).Substring(4))
 
         outputFile.WriteLine(outFileName)
 
@@ -81,7 +81,7 @@ Partial Public Class UserDataForm
                 'clean up the leading or trailing carriage return/linefeed sequences
                 AllTextFileValues = Replace(Replace(AllTextFileValues, vbCr, ""), vbLf, "")
                 'Write the complete user data line
-                If AllTextFileValues <> "" Then outputFile.WriteLine(AllTextFileValues)
+                If AllTextFileValues <> "" Then outputFile.WriteLine(AllTextFileValues) : RecordsWritten += 1
                 ' reset for the next pass
                 AllTextFileValues = ""
             Else
@@ -103,7 +103,7 @@ Partial Public Class UserDataForm
                 ' drop; a blank input line ends up empty here and is not written.
                 AllTextFileValues = AllTextFileValues.Substring(0, AllTextFileValues.Length - 1)
                 AllTextFileValues = Replace(Replace(AllTextFileValues, vbCr, ""), vbLf, "")
-                If AllTextFileValues <> "" Then outputFile.WriteLine(AllTextFileValues)
+                If AllTextFileValues <> "" Then outputFile.WriteLine(AllTextFileValues) : RecordsWritten += 1
                 AllTextFileValues = ""
             End If
         End While
@@ -146,14 +146,16 @@ Partial Public Class UserDataForm
             ' qualifier path.
             If IO.Path.GetFileName(geocodeFile).Substring(0, 4) = "000M" Then
                 rewrite_OldUserData(geocodeFile, True)
+                GeoFilesLoaded += 1
 
             ElseIf IO.Path.GetFileName(geocodeFile).Substring(0, 4) = "000N" Then
 
                 rewrite_OldUserData(geocodeFile, False)
+                GeoFilesLoaded += 1
 
             End If
-            Label14.Text = "Added: " & GeoFilesLoaded.ToString("N0")
-            Label98.Text = "Loaded: " & LoadedUserLocations.Count.ToString("N0")
+            Label99.Text = "Added: " & GeoFilesLoaded.ToString("N0")
+            Label100.Text = "Loaded: " & LoadedUserLocations.Count.ToString("N0")
             ' The loop runs on the UI thread, so Refresh is what repaints the count labels between
             ' files.
             Me.Refresh()

@@ -81,11 +81,12 @@ Partial Public Class UserDataForm
         ' clear the resultcase records and set it to zero members
         resultcaseList.Clear()
         ' These are six counters, one for each status code 0 to 5; resultcaseList is cleared first
-        ' so that it holds exactly six.
+        ' so that it holds exactly six, and resultcaseLoadedList keeps its tallies and only gets
+        ' the counters it lacks.
         Dim i As Integer = 0
         For i = 0 To 5
             resultcaseList.Add(0)
-            resultcaseLoadedList.Add(0)
+            If resultcaseLoadedList.Count <= i Then resultcaseLoadedList.Add(0)
         Next
 
 
@@ -102,9 +103,10 @@ Partial Public Class UserDataForm
                 line = tr1.ReadLine
                 ' Each line is "id,status", and Val turns a non-numeric status into 0; for
                 ' example, "u1,3" sets IndexDict("u1") to 3 and adds one to counter 3. If an ID
-                ' appears more than once, it keeps the status from its last line.
+                ' appears more than once, it keeps the status from its last line. A blank line or
+                ' one without a comma is skipped.
                 strArrTmp = line.Split(",")
-                If strArrTmp.Length <> 0 Then
+                If strArrTmp.Length > 1 Then
                     Dim id As String = strArrTmp(0)
                     Dim upi As Integer = CInt(Val(strArrTmp(1)))
                     IndexDict(id) = upi
@@ -129,7 +131,7 @@ Partial Public Class UserDataForm
         Dim sum As Integer = 0
 
         ' The counts are rebuilt from IndexDict alone; for example, statuses {3, 3, 5} give the
-        ' counts 0,0,0,2,0,1.
+        ' counts 0,0,0,2,0,1. As in loadIndex, a status outside 0 to 5 is not counted.
         resultcaseList.Clear()
         Dim i As Integer = 0
         For i = 0 To 5
@@ -137,7 +139,7 @@ Partial Public Class UserDataForm
         Next
 
         For Each id As KeyValuePair(Of String, Integer) In IndexDict
-            resultcaseList(id.Value) += 1
+            If id.Value >= 0 And id.Value < 6 Then resultcaseList(id.Value) += 1
         Next
 
     End Sub
@@ -204,6 +206,7 @@ Partial Public Class UserDataForm
         ' Lines are written as "id,status", the same form that loadIndex parses back.
         For Each usercheck In localDict
             theStringWriter.WriteLine(usercheck.Key & "," & usercheck.Value)
+            s += 1
         Next
         theStringWriter.Close()
         Return s
@@ -228,6 +231,7 @@ Partial Public Class UserDataForm
             loc = Replace(Replace(loc, ControlChars.Quote, ""), ",", ";").Trim
             If Not user = "" AndAlso Not loc = "" Then
                 theStringWriter.WriteLine(user & "," & loc)
+                s += 1
                 If IndexDict.ContainsKey(user) Then
                     ' A status of 0 or 1 is raised to 2, and higher statuses are left alone. The
                     ' location line is written even when the user ID is missing from IndexDict.
@@ -245,7 +249,7 @@ Partial Public Class UserDataForm
     End Function
     Private Sub loadLocationIndex()
         Dim index_pathName As String = LocationGeocodeIndex_Path
-        UserLocationDict.Clear()
+        LocationGeocodeDict.Clear()
         If File.Exists(index_pathName) Then
             Dim tr3 As New StreamReader(index_pathName)
             Dim line As String
@@ -255,8 +259,7 @@ Partial Public Class UserDataForm
             While tr3.Peek() <> -1
                 line = tr3.ReadLine
                 ' Each line is lat,lon,location. A later line for the same location overwrites an
-                ' earlier one, and entries already in LocationGeocodeDict that are not in the file
-                ' remain.
+                ' earlier one; LocationGeocodeDict holds only what the file gives.
                 strArr = line.Split(",")
                 lat = CDbl(strArr(0))
                 lon = CDbl(strArr(1))
@@ -287,6 +290,7 @@ Partial Public Class UserDataForm
             loc = Replace(Replace(usercheck.Key, ControlChars.Quote, ""), ",", ";").Trim
             If Not loc = "" Then
                 theStringWriter.WriteLine(usercheck.Value.Key & "," & usercheck.Value.Value & "," & loc)
+                s += 1
             End If
         Next
         theStringWriter.Close()

@@ -64,34 +64,54 @@ Public Class UserDataFormTests
     End Sub
 
     <Test>
+    Public Sub UserDataReadAfterAPhotoImportTakesTheImportedUsersToo()
+        Dim photoFile = WriteFile("Berlin/Berlin_Part1_2_Tile1.txt", "ID,UserID", "1,1@N01", "2,5@N01")
+        Answer(photoFile)
+        Click(form, "Button3")
+        WriteUsersAndGeocodes()
+        Click(form, "Button9")
+        Assert.That(Text("Label100"), [Is].EqualTo("Distinct locations: 4"))
+    End Sub
+
+    <Test>
     Public Sub RebuildMatchesUserLocationsWithGeocodesAndWritesTheIndexes()
         WriteUsersAndGeocodes()
+        WriteFile("02_UserData/UserIndex.txt", "6@N01,4")
+        WriteFile("02_UserData/01_UserData/kept.txt", "UserID,Location", "6@N01,Lima")
         Click(form, "Button10")
-        ' Matched locations get status 3, a failed geocode 5, a user without location 1.
+        ' Matched locations get status 3, a failed geocode 5, a user without location 1; status 4 is kept.
         Assert.That(File.ReadAllLines(Path.Combine(userFolder, "UserIndex.txt")),
-                    [Is].EquivalentTo({"1@N01,3", "2@N01,3", "3@N01,1", "4@N01,5", "5@N01,2"}))
+                    [Is].EquivalentTo({"1@N01,3", "2@N01,3", "3@N01,1", "4@N01,5", "5@N01,2", "6@N01,4"}))
         Assert.That(File.ReadAllLines(Path.Combine(userFolder, "UserGeocodeIndex.txt")),
                     [Is].EquivalentTo({"52.52,13.4,1@N01", "48.85,2.35,2@N01"}))
         Assert.That(File.ReadAllLines(Path.Combine(userFolder, "UserLocationIndex.txt")),
-                    [Is].EquivalentTo({"1@N01,Berlin", "2@N01,Paris; France", "4@N01,Nowhere", "5@N01,Oslo"}))
+                    [Is].EquivalentTo({"1@N01,Berlin", "2@N01,Paris; France", "4@N01,Nowhere", "5@N01,Oslo", "6@N01,Lima"}))
         Assert.That(Text("Label103"), [Is].EqualTo("Total geocode matches written: 2"))
-        Assert.That(Text("Label99"), [Is].EqualTo("Total users: 5"))
+        Assert.That(Text("Label99"), [Is].EqualTo("Total users: 6"))
         Assert.That(Text("Label101"), [Is].EqualTo("Total geocodes: 4 (skipped: 0)"))
         Assert.That(Text("Label102"), [Is].EqualTo("Distinct succesfull geocodes: 2"))
-        Assert.That(Text("Label94"), [Is].EqualTo("5"))
+        Assert.That(Text("Label94"), [Is].EqualTo("6"))
         Assert.That(Text("Label89"), [Is].EqualTo("2 (67%)"))
         Assert.That(Text("Label91"), [Is].EqualTo("1"))
+        Assert.That(Text("Label90"), [Is].EqualTo("1"))
     End Sub
 
     <Test>
     Public Sub LoadingTheIndexShowsStatisticsAndReportsBadStatuses()
-        WriteFile("02_UserData/UserIndex.txt", "a@N01,0", "b@N01,3", "c@N01,2", "d@N01,7")
+        ' A blank line and one without a status are passed over.
+        WriteFile("02_UserData/UserIndex.txt", "a@N01,0", "b@N01,3", "", "c@N01,2", "e@N01", "d@N01,7")
         Answer("OK")
         Click(form, "Button1")
         Assert.That(Messages, [Is].EqualTo({" UserIndex entry for d@N01 is outside the allowed range (7)."}))
         Assert.That(Text("Label94"), [Is].EqualTo("4"))
         Assert.That(Text("Label92"), [Is].EqualTo("2 (50%)"))
         Assert.That(Text("Label89"), [Is].EqualTo("1 (50%)"))
+        ' Users with a location or a geocode result, out of all users with user data.
+        Assert.That(Text("Label93"), [Is].EqualTo("2 (100%)"))
+
+        ' Counting again leaves the bad status out as loading did.
+        Click(form, "Button9")
+        Assert.That(Text("Label15"), [Is].EqualTo("Remaining: 1"))
     End Sub
 
     <Test>
