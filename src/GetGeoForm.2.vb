@@ -324,12 +324,12 @@ Partial Public Class GetGeoForm
             End If
             SaveExportSettings(_fileName, True)
 
-            ' Exit Try on cancel, and any exception leaving the loop, still run the Finally block,
-            ' so the photos gathered so far and the log are written before control leaves.
             ' One overlay for the current outline and one for the done tiles serve the whole item,
             ' so each tile replaces the outline instead of stacking new overlays on the map.
             Dim polyCurrentOv As New GMap.NET.WindowsForms.GMapOverlay(GMapControl1, "polyCurrentOv")
             Dim polyDoneOv As New GMap.NET.WindowsForms.GMapOverlay(GMapControl1, "polyDoneOv")
+            ' Exit Try on cancel, and any exception leaving the loop, still run the Finally block,
+            ' so the photos gathered so far and the log are written before control leaves.
             Try '#Whole loop must be in TRY-Catch block to allow cancelling anytime.
 
                 ' TextBox11 and TextBox12 give the first and last tile numbers; the loop variable
