@@ -67,11 +67,11 @@ Partial Public Class GetGeoForm
         If BatchQuery.Count = 0 Then
             AddQueryToBatch(True)
         ElseIf (BatchQuery.Count <> 1) Then
-            Dim a As Integer
-            a = MessageBox.Show("A total of " & BatchQuery.Count.ToString & " items will be batch-processed. Continue?", "BatchQuery", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
-            ' 7 and 2 are the DialogResult values No and Cancel. Either one keeps BatchQuery as it
-            ' is, unlike the single-item prompt further down, which clears it.
-            If a = 7 Or a = 2 Then
+            Dim answer As Integer
+            answer = MessageBox.Show("A total of " & BatchQuery.Count.ToString & " items will be batch-processed. Continue?", "BatchQuery", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
+            ' No and Cancel keep BatchQuery as it is, unlike the single-item prompt further down,
+            ' which clears it.
+            If answer = DialogResult.No Or answer = DialogResult.Cancel Then
                 Outputtextbox.Text &= "Query aborted. Batch List NOT cleared (clear if necessary)." & vbNewLine
                 Exit Sub
             End If
@@ -308,9 +308,9 @@ Partial Public Class GetGeoForm
             ' the loop below runs. With end tile 30 and start 12 it reports 19. Aborting here also
             ' clears BatchQuery.
             If BatchQuery.Count = 1 Then
-                Dim a As Integer
-                a = MessageBox.Show(Val(TextBox12.Text) + 1 - Val(TextBox11.Text) & " Tiles will be queried. Continue?", "GridQuery", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
-                If a = 7 Or a = 2 Then
+                Dim answer As Integer
+                answer = MessageBox.Show(Val(TextBox12.Text) + 1 - Val(TextBox11.Text) & " Tiles will be queried. Continue?", "GridQuery", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
+                If answer = DialogResult.No Or answer = DialogResult.Cancel Then
                     Outputtextbox.Text &= "Query aborted." & vbNewLine
                     BatchQuery.Clear()
                     Exit Sub

@@ -564,15 +564,15 @@ Partial Public Class GetGeoForm
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         ' Only confirms the abort. The actual stop depends on whatever reads the shared cancel
         ' flag.
-        Dim specifies As Integer = MessageBox.Show("Abort and Save queried data?",
+        Dim answer As Integer = MessageBox.Show("Abort and Save queried data?",
                                                    "GridQuery", MessageBoxButtons.YesNo,
                                                    MessageBoxIcon.Question,
                                                    MessageBoxDefaultButton.Button1)
         ' Show returns DialogResult.Yes, whose value 6 equals vbYes.
-        If specifies = vbYes Then
+        If answer = vbYes Then
             cancel = True
             ' Appends a CR LF ended line so later output starts on a new line.
-            Outputtextbox.Text = Outputtextbox.Text & "Aborted." & Chr(13) & Chr(10)
+            Outputtextbox.Text = Outputtextbox.Text & "Aborted." & vbCrLf
         End If
 
     End Sub

@@ -118,7 +118,7 @@ Partial Public Class GetGeoForm
         ExitQuery = False
 
         Dim i, j As Integer
-        Dim k As Integer
+        Dim answer As Integer
         Dim collection As PhotoCollection = Nothing
         Dim counts As Integer
         counts = 0
@@ -187,13 +187,12 @@ Run_Loop:
                     Threading.Thread.Sleep(2000)
                     GoTo Run_Loop
                 ElseIf counts = 3 Then
-                    k = MessageBox.Show("Lost connection. Check your Internet connection. Do you want to repeat the query? (Cancel will abort and save results)", "Lost Connection", MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
-                    ' MessageBox returns DialogResult.OK (1) or Cancel (2); OK resets the counter
-                    ' so three more silent retries follow.
-                    If k = 1 Then
+                    answer = MessageBox.Show("Lost connection. Check your Internet connection. Do you want to repeat the query? (Cancel will abort and save results)", "Lost Connection", MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
+                    ' OK resets the counter so three more silent retries follow.
+                    If answer = DialogResult.OK Then
                         counts = 0
                         GoTo Run_Loop
-                    ElseIf k = 2 Then
+                    ElseIf answer = DialogResult.Cancel Then
                         ' ExitQuery tells the caller to stop paging and keep the photos collected
                         ' so far.
                         ExitQuery = True
@@ -397,7 +396,7 @@ Run_Loop:
     ''' here.
     ''' </summary>
     Private Function countqueries(run As Integer, runs As Integer) As Boolean
-        Dim zz As Integer
+        Dim answer As Integer
         Dim go As Boolean
         go = True
 
@@ -407,15 +406,15 @@ Run_Loop:
             ' More queries today than the set limit
             If My.Settings.queries > Val(TextBox13.Text) Then
                 If Not CheckBox25.Checked Then
-                    zz = MessageBox.Show("Reached more than 3000 API Calls today - Set back to zero and continue or abort & save results?", "Reached High Number of API Calls", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
+                    answer = MessageBox.Show("Reached more than 3000 API Calls today - Set back to zero and continue or abort & save results?", "Reached High Number of API Calls", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
                     ' Yes resets the counter and continues. No leaves the count as it is, so the
                     ' same question comes back on the next call; Cancel makes the method return
                     ' False.
-                    If zz = MsgBoxResult.Yes Then
+                    If answer = MsgBoxResult.Yes Then
                         My.Settings.queries = 0
                         go = True
                     End If
-                    If zz = MsgBoxResult.Cancel Then
+                    If answer = MsgBoxResult.Cancel Then
                         go = False
                     End If
                 Else

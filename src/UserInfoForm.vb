@@ -414,7 +414,7 @@ repeat:
                         ' Commas in the name fields become semicolons and double quotes become spaces.
                         ' Location and Description are wrapped in quotes with their inner quotes
                         ' replaced, so embedded commas do not split fields.
-                        Dim output() As String = {i, ",", Replace(Replace(userdetails.UserName, ",", ";"), Chr(34), " "), ",", Replace(Replace(userdetails.UserId, ",", ";"), Chr(34), " "), ",", Replace(Replace(userdetails.RealName, ",", ";"), Chr(34), " "), ",", userdetails.Gender, ",", userdetails.IsPro, ",", Chr(34), Replace(Replace(userdetails.Location, Chr(34), " "), Chr(34), " "), Chr(34), ",", Chr(34), Replace(description, Chr(34), " "), Chr(34), ",", userdetails.PhotosSummary.FirstTakenDate, ",", userdetails.PhotosSummary.PhotoCount, ",", userdetails.PhotosSummary.Views}
+                        Dim output() As String = {i, ",", Replace(Replace(userdetails.UserName, ",", ";"), ControlChars.Quote, " "), ",", Replace(Replace(userdetails.UserId, ",", ";"), ControlChars.Quote, " "), ",", Replace(Replace(userdetails.RealName, ",", ";"), ControlChars.Quote, " "), ",", userdetails.Gender, ",", userdetails.IsPro, ",", ControlChars.Quote, Replace(Replace(userdetails.Location, ControlChars.Quote, " "), ControlChars.Quote, " "), ControlChars.Quote, ",", ControlChars.Quote, Replace(description, ControlChars.Quote, " "), ControlChars.Quote, ",", userdetails.PhotosSummary.FirstTakenDate, ",", userdetails.PhotosSummary.PhotoCount, ",", userdetails.PhotosSummary.Views}
                         outfile.WriteLine(String.Concat(output))
                     Next
                     outfile.Flush()
@@ -445,7 +445,7 @@ writefile:
 
                 ' Unlike the write every 500 users, this line replaces only commas in UserName, UserId
                 ' and RealName; their double quotes are kept.
-                Dim output() As String = {ii, ",", Replace(userdetails.UserName, ",", ";"), ",", Replace(userdetails.UserId, ",", ";"), ",", Replace(userdetails.RealName, ",", ";"), ",", userdetails.Gender, ",", userdetails.IsPro, ",", Chr(34), Replace(userdetails.Location, Chr(34), " "), Chr(34), ",", Chr(34), Replace(description, Chr(34), " "), Chr(34), ",", userdetails.PhotosSummary.FirstTakenDate, ",", userdetails.PhotosSummary.PhotoCount, ",", userdetails.PhotosSummary.Views}
+                Dim output() As String = {ii, ",", Replace(userdetails.UserName, ",", ";"), ",", Replace(userdetails.UserId, ",", ";"), ",", Replace(userdetails.RealName, ",", ";"), ",", userdetails.Gender, ",", userdetails.IsPro, ",", ControlChars.Quote, Replace(userdetails.Location, ControlChars.Quote, " "), ControlChars.Quote, ",", ControlChars.Quote, Replace(description, ControlChars.Quote, " "), ControlChars.Quote, ",", userdetails.PhotosSummary.FirstTakenDate, ",", userdetails.PhotosSummary.PhotoCount, ",", userdetails.PhotosSummary.Views}
                 outfile2.WriteLine(String.Concat(output))
             Next
             outfile2.Flush()
