@@ -53,11 +53,11 @@ Partial Public Class GetGeoForm
 
         '# Initial setup
 
-        Dim batchitems As String = Application.StartupPath & "\"
+        Dim AppPath As String = Application.StartupPath & "\"
         ' Part files, GridCoordinates.txt and log.txt go into a subfolder of this one, named after
         ' each item's query name.
-        If Not System.IO.Directory.Exists(batchitems & "Output") Then
-            System.IO.Directory.CreateDirectory(batchitems & "Output")
+        If Not System.IO.Directory.Exists(AppPath & "Output") Then
+            System.IO.Directory.CreateDirectory(AppPath & "Output")
         End If
 
         Dim i As Integer = 0
@@ -176,17 +176,17 @@ Partial Public Class GetGeoForm
             Dim _dateFormat As String = "M/dd/yyyy H:mm:ss"
             Dim _photoList As New List(Of Photo)
             _photoList.Capacity = _maxresults
-            ' c_tile, n_tile, e_tile and w_tile keep the item's whole area (south, north, east,
+            ' s_tile, n_tile, e_tile and w_tile keep the item's whole area (south, north, east,
             ' west). This is needed because searchOptions.BoundaryBox is overwritten for every
             ' tile and subgrid. They clamp the last row and column and are written to the log.
-            Dim c_tile As Double = searchOptions.BoundaryBox.MinimumLatitude
+            Dim s_tile As Double = searchOptions.BoundaryBox.MinimumLatitude
             Dim n_tile As Double = searchOptions.BoundaryBox.MaximumLatitude
             Dim e_tile As Double = searchOptions.BoundaryBox.MaximumLongitude
             Dim w_tile As Double = searchOptions.BoundaryBox.MinimumLongitude
-            ' In the tile loop, latitude_n is the current tile's north edge, ntile_n its south
+            ' In the tile loop, latitude_n is the current tile's north edge, stile_n its south
             ' edge, longitude_n its west edge and etile_n its east edge.
             Dim ctile_n As Double = 0
-            Dim ntile_n As Double = 0
+            Dim stile_n As Double = 0
             Dim etile_n As Double = 0
             Dim wtile_n As Double = 0
             Dim finished As Boolean = False
@@ -295,12 +295,12 @@ Partial Public Class GetGeoForm
                 ' One tile spans _tilesize km converted with the same factors as above. For
                 ' example, 10 km gives 10000 / 111120 ≈ 0.09° latitude and 10000 / 88896 ≈ 0.1125°
                 ' longitude.
-                ntile_n = n_tile - ((_tilesize * 1000) / 111120) '#latitude
+                stile_n = n_tile - ((_tilesize * 1000) / 111120) '#latitude
                 etile_n = w_tile + ((_tilesize * 1000) / 88896) '#longitude
             Else
                 latitude_n = n_tile - ((tiley - 1) * ((_tilesize * 1000) / 111120))
                 longitude_n = w_tile + ((_startwith - 1) * ((_tilesize * 1000) / 88896))
-                ntile_n = latitude_n - ((_tilesize * 1000) / 111120) '#latitude
+                stile_n = latitude_n - ((_tilesize * 1000) / 111120) '#latitude
                 etile_n = longitude_n + ((_tilesize * 1000) / 88896) '#longitude
             End If
 
@@ -319,8 +319,8 @@ Partial Public Class GetGeoForm
 
             ' File.CreateText replaces existing files, so rerunning a query name overwrites part
             ' files whose names repeat.
-            If Not System.IO.Directory.Exists(batchitems & "Output\" & _fileName) Then
-                System.IO.Directory.CreateDirectory(batchitems & "Output\" & _fileName)
+            If Not System.IO.Directory.Exists(AppPath & "Output\" & _fileName) Then
+                System.IO.Directory.CreateDirectory(AppPath & "Output\" & _fileName)
             End If
             SaveExportSettings(_fileName, True)
 
@@ -348,7 +348,7 @@ Partial Public Class GetGeoForm
                             ' This depends on the subgrid pass restoring the tile's box before the
                             ' loop reaches this point.
                             latitude_n = searchOptions.BoundaryBox.MinimumLatitude
-                            ntile_n = latitude_n - ((_tilesize * 1000) / 111120)
+                            stile_n = latitude_n - ((_tilesize * 1000) / 111120)
                             _startwith = 1
                             tilex += 1
                         Else
@@ -365,12 +365,12 @@ Partial Public Class GetGeoForm
                     ' area with 0.1125° tiles would give a fifth tile ending at 0.5625°, which is
                     ' clamped to 0.5°.
                     If etile_n > e_tile Then etile_n = e_tile
-                    If ntile_n < c_tile Then ntile_n = c_tile
+                    If stile_n < s_tile Then stile_n = s_tile
                     Dim f1 As New List(Of GMap.NET.PointLatLng)
                     ' From here on, queryFlickr and the drawing code read the current tile from
                     ' searchOptions.BoundaryBox.
                     searchOptions.BoundaryBox.MaximumLatitude = latitude_n
-                    searchOptions.BoundaryBox.MinimumLatitude = ntile_n
+                    searchOptions.BoundaryBox.MinimumLatitude = stile_n
                     searchOptions.BoundaryBox.MaximumLongitude = etile_n
                     searchOptions.BoundaryBox.MinimumLongitude = longitude_n
 
@@ -434,7 +434,7 @@ Partial Public Class GetGeoForm
                             _subquerycount = 0
                             _count_parts += 1 '# Part of full searchOptions
                             Outputtextbox.Text &= "Writing " & _fileName & "_Part" & _count_parts & "_" & _maxresults & "_Grid" & _start_loop & ".txt ..." & vbNewLine
-                            Dim _textEventFile As TextWriter = File.CreateText(batchitems & "Output\" & _fileName & "\" & _fileName & "_Part" & _count_parts & "_" & _maxresults & "_Grid" & _start_loop & ".txt")
+                            Dim _textEventFile As TextWriter = File.CreateText(AppPath & "Output\" & _fileName & "\" & _fileName & "_Part" & _count_parts & "_" & _maxresults & "_Grid" & _start_loop & ".txt")
                             _textEventFile.WriteLine("ID,Latitude,Longitude,NAME,URL,PhotoID,Owner,UserID,DateTaken,UploadDate,Views,Tags,MTags")
                             For Each x As Photo In _photoList
                                 _count_writeloops += 1
@@ -577,7 +577,7 @@ Partial Public Class GetGeoForm
                                         ' part 4 of subgrid 2 in tile 7 gives
                                         ' lake_Part4_4000_Tile7Sub2.txt.
                                         Outputtextbox.Text &= "Writing " & _fileName & "_Part" & _count_parts & "_" & _maxresults & "_Tile" & _start_loop & "Sub" & _subgridcount & ".txt ..." & vbNewLine
-                                        Dim _textEventFile As TextWriter = File.CreateText(batchitems & "Output\" & _fileName & "\" & _fileName & "_Part" & _count_parts & "_" & _maxresults & "_Tile" & _start_loop & "Sub" & _subgridcount & ".txt")
+                                        Dim _textEventFile As TextWriter = File.CreateText(AppPath & "Output\" & _fileName & "\" & _fileName & "_Part" & _count_parts & "_" & _maxresults & "_Tile" & _start_loop & "Sub" & _subgridcount & ".txt")
                                         _textEventFile.WriteLine("ID,Latitude,Longitude,NAME,URL,PhotoID,Owner,UserID,DateTaken,UploadDate,Views,Tags,MTags")
                                         For Each x As Photo In _photoList
                                             _count_writeloops += 1
@@ -692,7 +692,7 @@ Partial Public Class GetGeoForm
                 ' progress.
                 Outputtextbox.Text &= "Writing " & _fileName & "_Part" & _count_parts & "_" & _photoList.Count & "_Tile" & _start_loop - 1 & ".txt ..." & vbNewLine
                 _count_writeloops = 0
-                Dim _textEventFile As TextWriter = File.CreateText(batchitems & "Output\" & _fileName & "\" & _fileName & "_Part" & _count_parts & "_" & _photoList.Count & "_Tile" & _start_loop - 1 & ".txt")
+                Dim _textEventFile As TextWriter = File.CreateText(AppPath & "Output\" & _fileName & "\" & _fileName & "_Part" & _count_parts & "_" & _photoList.Count & "_Tile" & _start_loop - 1 & ".txt")
                 _textEventFile.WriteLine("ID,Latitude,Longitude,NAME,URL,PhotoID,Owner,UserID,DateTaken,UploadDate,Views,Tags,MTags")
                 For Each x As Photo In _photoList
                     _count_writeloops += 1
@@ -719,7 +719,7 @@ Partial Public Class GetGeoForm
                 _count_writeloops = 0
                 ' Lists every ring point collected for tiles and subgrids, with a running ID and
                 ' in the order they were searched.
-                Dim _gridCoordinates As TextWriter = File.CreateText(batchitems & "Output\" & _fileName & "\GridCoordinates.txt")
+                Dim _gridCoordinates As TextWriter = File.CreateText(AppPath & "Output\" & _fileName & "\GridCoordinates.txt")
                 _gridCoordinates.WriteLine("ID,Latitude,Longitude")
                 For Each z As GMap.NET.PointLatLng In _queryarray
                     _count_writeloops += 1
@@ -735,7 +735,7 @@ Partial Public Class GetGeoForm
                 Outputtextbox.Text &= "Writing log.txt" & vbNewLine
                 ' log.txt records the settings as they stood in the controls, followed by a copy
                 ' of the output box.
-                Dim _ProfileEventFile As TextWriter = File.CreateText(batchitems & "Output\" & _fileName & "\log.txt")
+                Dim _ProfileEventFile As TextWriter = File.CreateText(AppPath & "Output\" & _fileName & "\log.txt")
                 _ProfileEventFile.WriteLine("profilename " & ComboBox5.Text)
                 _ProfileEventFile.WriteLine("profilesave " & TextBox4.Text)
 
@@ -773,7 +773,7 @@ Partial Public Class GetGeoForm
 
                 ' The item's whole area is logged from the saved bounds, since searchOptions now
                 ' holds only the last tile or subgrid.
-                _ProfileEventFile.WriteLine("bottom-left: " & c_tile & ", " & w_tile)
+                _ProfileEventFile.WriteLine("bottom-left: " & s_tile & ", " & w_tile)
                 _ProfileEventFile.WriteLine("top-right: " & n_tile & ", " & e_tile)
                 _ProfileEventFile.WriteLine("Tilesize: " & _tilesize)
                 _ProfileEventFile.WriteLine("Total number of tiles: " & totaltiles_n)

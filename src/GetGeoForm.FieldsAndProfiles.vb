@@ -106,19 +106,19 @@ Partial Public Class GetGeoForm
 
             TextBox2.Text = horizontal.ToString()
 
+            Dim latitudelow As Double
             Dim latitudeup As Double
-            Dim longtitudeup As Double
 
-            latitudeup = Val(TextBox6.Text)
-            longtitudeup = Val(TextBox5.Text)
+            latitudelow = Val(TextBox6.Text)
+            latitudeup = Val(TextBox5.Text)
 
             ' The centre longitude is the midpoint of the two edges, 4.05624 in the example. Only
             ' the upper end is clamped, to 180.
             xlong = vertical + (horizontal - vertical) / 2
             xlong = Math.Min(xlong, 180)
-            ' latitudeup is read from the bottom field (TextBox6) and longtitudeup from the top
-            ' field (TextBox5), so xlat is the midpoint of the existing latitude edges.
-            xlat = latitudeup + (longtitudeup - latitudeup) / 2
+            ' xlat is the midpoint of the existing latitude edges, bottom (TextBox6) and top
+            ' (TextBox5).
+            xlat = latitudelow + (latitudeup - latitudelow) / 2
             xlat = Math.Min(xlat, 90)
 
 
@@ -174,15 +174,15 @@ Partial Public Class GetGeoForm
             vertical = Math.Min(vertical, 180) 'due to rounding errors
             TextBox3.Text = vertical.ToString()
 
+            Dim latitudelow As Double
             Dim latitudeup As Double
-            Dim longtitudeup As Double
 
-            latitudeup = Val(TextBox6.Text)
-            longtitudeup = Val(TextBox5.Text)
+            latitudelow = Val(TextBox6.Text)
+            latitudeup = Val(TextBox5.Text)
 
             xlong = vertical + (horizontal - vertical) / 2
             xlong = Math.Min(xlong, 180)
-            xlat = latitudeup + (longtitudeup - latitudeup) / 2
+            xlat = latitudelow + (latitudeup - latitudelow) / 2
             xlat = Math.Min(xlat, 90)
 
 
@@ -226,18 +226,18 @@ Partial Public Class GetGeoForm
                 RaiseEvent updatemap(TextBox6, EventArgs.Empty)
             End If
         ElseIf CheckBox23.Checked = True Then 'square box adjust
-            Dim longtitudeup As Double
             Dim latitudeup As Double
+            Dim latitudelow As Double
 
             BoxWidthInKm = Val(TextBox7.Text)
 
-            latitudeup = Val(TextBox6.Text) 'box anchor, vertical
+            latitudelow = Val(TextBox6.Text) 'box anchor, vertical
             ' Example: box size 10 km and bottom 52.0 give top 52.0 + 10000 / 111120 = 52.09. The
             ' top edge is capped at 90.
-            longtitudeup = latitudeup + BoxWidthInKm * 1000 / 111120
-            longtitudeup = Math.Min(longtitudeup, 90)
+            latitudeup = latitudelow + BoxWidthInKm * 1000 / 111120
+            latitudeup = Math.Min(latitudeup, 90)
 
-            TextBox5.Text = longtitudeup.ToString()
+            TextBox5.Text = latitudeup.ToString()
 
             ' The longitude edges are left untouched. They are only read to recompute the centre
             ' longitude.
@@ -245,7 +245,7 @@ Partial Public Class GetGeoForm
             vertical = Val(TextBox3.Text)
             xlong = vertical + (horizontal - vertical) / 2
             xlong = Math.Min(xlong, 180)
-            xlat = latitudeup + (longtitudeup - latitudeup) / 2
+            xlat = latitudelow + (latitudeup - latitudelow) / 2
             xlat = Math.Min(xlat, 90)
 
 
@@ -287,22 +287,22 @@ Partial Public Class GetGeoForm
             End If
 
         ElseIf CheckBox23.Checked = True Then 'square box adjust
-            Dim longtitudelow As Double
-            Dim longtitudeup As Double
+            Dim latitudelow As Double
+            Dim latitudeup As Double
 
             BoxWidthInKm = Val(TextBox7.Text)
 
-            longtitudeup = Val(TextBox5.Text)
+            latitudeup = Val(TextBox5.Text)
             ' Example: top 52.09 and size 10 km give bottom 52.09 - 0.09 = 52.0.
-            longtitudelow = longtitudeup - BoxWidthInKm * 1000 / 111120
+            latitudelow = latitudeup - BoxWidthInKm * 1000 / 111120
 
             ' Only values above 90 are limited, so a bottom edge south of -90 passes through
             ' unchanged.
-            longtitudelow = Math.Min(longtitudelow, 90)
+            latitudelow = Math.Min(latitudelow, 90)
 
 
 
-            TextBox6.Text = longtitudelow.ToString()
+            TextBox6.Text = latitudelow.ToString()
 
 
             horizontal = Val(TextBox2.Text)
@@ -310,7 +310,7 @@ Partial Public Class GetGeoForm
 
             xlong = vertical + (horizontal - vertical) / 2
             xlong = Math.Min(xlong, 180)
-            xlat = longtitudelow + (longtitudeup - longtitudelow) / 2
+            xlat = latitudelow + (latitudeup - latitudelow) / 2
             xlat = Math.Min(xlat, 90)
 
             longtitude.Text = xlong.ToString()

@@ -24,14 +24,12 @@ Partial Public Class GetGeoForm
 #Region "Preview tile creation"
 
     ''' <summary>
-    ''' Despite the names, lngbbmin/lngbbmax hold the latitude bounds (they are built from latbb)
-    ''' and latbbmin/latbbmax hold the longitude bounds. Every PointLatLng below therefore gets them
-    ''' in lat, lng order. Both modes end with the same four bounds, which drive the markers, the
-    ''' tile count and the grid.
+    ''' latbbmin/latbbmax hold the latitude bounds and lngbbmin/lngbbmax the longitude bounds. Both
+    ''' modes end with the same four bounds, which drive the markers, the tile count and the grid.
     ''' </summary>
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Me.updatemap, Button5.Click
         'create boundingboxes
-        Dim latbb As Double = CDbl(latitude.Text), lngbb As Double = CDbl(longtitude.Text), lngbbmin As Double, latbbmin As Double, lngbbmax As Double, latbbmax As Double, bbstep As Double, lngbbtemp As Double, latbbtemp As Double, bbcount As Integer, tilewidth As Double, tilelength As Double, lngbb2 As Double, latbb2 As Double, lngbb3 As Double, latbb3 As Double
+        Dim latbb As Double = CDbl(latitude.Text), lngbb As Double = CDbl(longtitude.Text), latbbmin As Double, lngbbmin As Double, latbbmax As Double, lngbbmax As Double, bbstep As Double, latbbtemp As Double, lngbbtemp As Double, bbcount As Integer, tilewidth As Double, tilelength As Double, latbb2 As Double, lngbb2 As Double, latbb3 As Double, lngbb3 As Double
 
         If CheckBox23.Checked Then
             If RadioButton1.Checked = True Then
@@ -49,30 +47,30 @@ Partial Public Class GetGeoForm
             End If
             ' 1° of longitude = cos(latitude) * 40075 km / 360°
             ' 1° of latitude = 40008 km / 360°
-            lngbbmin = latbb - bbstep / 2 * 1000 / 111120
+            latbbmin = latbb - bbstep / 2 * 1000 / 111120
             ' Latitude bounds are clamped to the poles.
-            If lngbbmin < -90 Then lngbbmin = -90
-            lngbbmax = latbb + bbstep / 2 * 1000 / 111120
-            If lngbbmax > 90 Then lngbbmax = 90
+            If latbbmin < -90 Then latbbmin = -90
+            latbbmax = latbb + bbstep / 2 * 1000 / 111120
+            If latbbmax > 90 Then latbbmax = 90
             ' Longitude uses a fixed 88896 m per degree whatever the latitude, so a 10 km width
             ' gives 5000/88896 ≈ 0.056° either side.
-            latbbmin = lngbb - tilewidth / 2 * 1000 / 88896
-            If latbbmin < -180 Then latbbmin = -180
-            latbbmax = lngbb + tilewidth / 2 * 1000 / 88896
-            If latbbmax > 180 Then latbbmax = 180
+            lngbbmin = lngbb - tilewidth / 2 * 1000 / 88896
+            If lngbbmin < -180 Then lngbbmin = -180
+            lngbbmax = lngbb + tilewidth / 2 * 1000 / 88896
+            If lngbbmax > 180 Then lngbbmax = 180
         Else
             ' Val parses only '.' as the decimal mark, so commas are swapped first. Text Val
             ' cannot read becomes 0.
-            lngbbmax = Val(Replace(TextBox5.Text, ",", "."))
-            lngbbmin = Val(Replace(TextBox6.Text, ",", "."))
-            latbbmax = Val(Replace(TextBox2.Text, ",", "."))
-            latbbmin = Val(Replace(TextBox3.Text, ",", "."))
+            latbbmax = Val(Replace(TextBox5.Text, ",", "."))
+            latbbmin = Val(Replace(TextBox6.Text, ",", "."))
+            lngbbmax = Val(Replace(TextBox2.Text, ",", "."))
+            lngbbmin = Val(Replace(TextBox3.Text, ",", "."))
 
             ' The parsed numbers are written back, so the boxes show the values actually used.
-            TextBox5.Text = lngbbmax
-            TextBox6.Text = lngbbmin
-            TextBox2.Text = latbbmax
-            TextBox3.Text = latbbmin
+            TextBox5.Text = latbbmax
+            TextBox6.Text = latbbmin
+            TextBox2.Text = lngbbmax
+            TextBox3.Text = lngbbmin
         End If
 
         With GMapControl1
@@ -101,10 +99,10 @@ Partial Public Class GetGeoForm
             polyOverlay.Markers.Add(New GMapMarkerGoogleRed(New PointLatLng(latbb, lngbb)))
         End If
 
-        polyOverlay.Markers.Add(New GMapMarkerCross(New PointLatLng(lngbbmin, latbbmin)))
-        polyOverlay.Markers.Add(New GMapMarkerCross(New PointLatLng(lngbbmin, latbbmax)))
-        polyOverlay.Markers.Add(New GMapMarkerCross(New PointLatLng(lngbbmax, latbbmin)))
-        polyOverlay.Markers.Add(New GMapMarkerCross(New PointLatLng(lngbbmax, latbbmax)))
+        polyOverlay.Markers.Add(New GMapMarkerCross(New PointLatLng(latbbmin, lngbbmin)))
+        polyOverlay.Markers.Add(New GMapMarkerCross(New PointLatLng(latbbmin, lngbbmax)))
+        polyOverlay.Markers.Add(New GMapMarkerCross(New PointLatLng(latbbmax, lngbbmin)))
+        polyOverlay.Markers.Add(New GMapMarkerCross(New PointLatLng(latbbmax, lngbbmax)))
         GMapControl1.Overlays.Add(polyOverlay)
         ' focus map on overlay
         GMapControl1.ZoomAndCenterMarkers(polyOverlay.Id)
@@ -119,14 +117,14 @@ Partial Public Class GetGeoForm
         ' Degrees to km via 60 nautical miles of 1852 m per degree: a latitude span of 0.09° gives
         ' 0.09·60·1.852 ≈ 10 km. Longitude uses 48 in place of 60, the same 0.8 ratio as
         ' 88896/111120.
-        Dim lngbbdistance As Double = Math.Round((lngbbmax - lngbbmin) * 60 * 1852 / 1000)
-        Dim latbbdistance As Double = Math.Round((latbbmax - latbbmin) * 48 * 1852 / 1000)
+        Dim latbbdistance As Double = Math.Round((latbbmax - latbbmin) * 60 * 1852 / 1000)
+        Dim lngbbdistance As Double = Math.Round((lngbbmax - lngbbmin) * 48 * 1852 / 1000)
 
-        ' Tiles across the east-west span: a span no bigger than one tile gives 1, otherwise the
+        ' Tiles along the north-south span: a span no bigger than one tile gives 1, otherwise the
         ' count is rounded up, so a 10 km span with 3 km tiles gives ceil(3.33) = 4.
-        If lngbbdistance <= tilelength Then tilewidth = 1 Else tilewidth = Math.Ceiling(lngbbdistance / tilelength)
+        If latbbdistance <= tilelength Then tilewidth = 1 Else tilewidth = Math.Ceiling(latbbdistance / tilelength)
 
-        If latbbdistance <= tilelength Then tilelength = 1 Else tilelength = Math.Ceiling(latbbdistance / tilelength)
+        If lngbbdistance <= tilelength Then tilelength = 1 Else tilelength = Math.Ceiling(lngbbdistance / tilelength)
 
         ' For example 4 across by 3 down gives 12. subgrid1 and subgrid2 stay 0 here, so the label
         ' shows the plain counts.
@@ -135,10 +133,10 @@ Partial Public Class GetGeoForm
         TextBox12.Text = bbcount
 
         '---------------------- draw grid----------------------------------------------------------
-        lngbb2 = lngbbmin
-        lngbbtemp = lngbbmax
+        latbb2 = latbbmin
         latbbtemp = latbbmax
-        latbb3 = latbbmin
+        lngbbtemp = lngbbmax
+        lngbb3 = lngbbmin
         bbcount = 1
 
         Dim l As Integer = 1
@@ -147,52 +145,52 @@ Partial Public Class GetGeoForm
         Dim rectArr As New List(Of PointLatLng), rect As List(Of PointLatLng), recArr As New List(Of PointLatLng)
         'add begin and end point
 
-        rectArr.Add(New PointLatLng(lngbbmax, latbbmin))
-        rectArr.Add(New PointLatLng(lngbbmax, latbbmax))
+        rectArr.Add(New PointLatLng(latbbmax, lngbbmin))
+        rectArr.Add(New PointLatLng(latbbmax, lngbbmax))
 
-        rectArr.Add(New PointLatLng(lngbbmin, latbbmax))
-        rectArr.Add(New PointLatLng(lngbbmin, latbbmin))
-        rectArr.Add(New PointLatLng(lngbbmax, latbbmin))
+        rectArr.Add(New PointLatLng(latbbmin, lngbbmax))
+        rectArr.Add(New PointLatLng(latbbmin, lngbbmin))
+        rectArr.Add(New PointLatLng(latbbmax, lngbbmin))
 
         'vertical. every +x degree a new rectangle has to be created, moving to the right
-        latbb2 = latbb3
+        lngbb2 = lngbb3
         ' Steps east by one tile width per half pass and draws each grid line as a zigzag: down at
         ' one longitude, along the bottom edge, up at the next. The joining runs lie on the
         ' outline, so only the vertical lines stand out. The last step is clamped to the east edge
         ' so the grid ends exactly on it.
-        Do While latbb2 < latbbtemp
-            latbb2 = latbb2 + CSng(Val(TextBox10.Text)) * 1000 / 88896 'increment left border. 
-            If latbb2 > latbbtemp Then latbb2 = latbbtemp
-            rectArr.Add(New PointLatLng(lngbbtemp, latbb2)) 'add top horizontal line point             
-            rectArr.Add(New PointLatLng(lngbb2, latbb2))
+        Do While lngbb2 < lngbbtemp
+            lngbb2 = lngbb2 + CSng(Val(TextBox10.Text)) * 1000 / 88896 'increment left border. 
+            If lngbb2 > lngbbtemp Then lngbb2 = lngbbtemp
+            rectArr.Add(New PointLatLng(latbbtemp, lngbb2)) 'add top horizontal line point             
+            rectArr.Add(New PointLatLng(latbb2, lngbb2))
             bbcount = bbcount + 1
 
-            latbb2 = latbb2 + CSng(Val(TextBox10.Text)) * 1000 / 88896   'increment the right border
-            If latbb2 > latbbtemp Then latbb2 = latbbtemp
-            rectArr.Add(New PointLatLng(lngbb2, latbb2))
-            rectArr.Add(New PointLatLng(lngbbtemp, latbb2)) 'add top horizontal line point
+            lngbb2 = lngbb2 + CSng(Val(TextBox10.Text)) * 1000 / 88896   'increment the right border
+            If lngbb2 > lngbbtemp Then lngbb2 = lngbbtemp
+            rectArr.Add(New PointLatLng(latbb2, lngbb2))
+            rectArr.Add(New PointLatLng(latbbtemp, lngbb2)) 'add top horizontal line point
 
             bbcount = bbcount + 1
         Loop
 
-        lngbb3 = lngbbtemp
+        latbb3 = latbbtemp
 
         ' Same zigzag for the horizontal lines, stepping south from the north bound by one tile
-        ' height and joining the runs along the west and east edges. lngbb2 still holds the south
-        ' bound, and latbb3 the west bound.
-        Do While lngbb3 > lngbb2
-            lngbb3 = lngbb3 - CSng(Val(TextBox10.Text)) * 1000 / 111120
-            If lngbb3 < lngbb2 Then lngbb3 = lngbb2
+        ' height and joining the runs along the west and east edges. latbb2 still holds the south
+        ' bound, and lngbb3 the west bound.
+        Do While latbb3 > latbb2
+            latbb3 = latbb3 - CSng(Val(TextBox10.Text)) * 1000 / 111120
+            If latbb3 < latbb2 Then latbb3 = latbb2
             'build rectangle
-            recArr.Add(New PointLatLng(lngbb3, latbbtemp))
-            recArr.Add(New PointLatLng(lngbb3, latbb3))
+            recArr.Add(New PointLatLng(latbb3, lngbbtemp))
+            recArr.Add(New PointLatLng(latbb3, lngbb3))
             l = l + 1
-            lngbb3 = lngbb3 - CSng(Val(TextBox10.Text)) * 1000 / 111120
-            If lngbb3 < lngbb2 Then lngbb3 = lngbb2
+            latbb3 = latbb3 - CSng(Val(TextBox10.Text)) * 1000 / 111120
+            If latbb3 < latbb2 Then latbb3 = latbb2
             'build rectangle
 
-            recArr.Add(New PointLatLng(lngbb3, latbb3))
-            recArr.Add(New PointLatLng(lngbb3, latbbtemp))
+            recArr.Add(New PointLatLng(latbb3, lngbb3))
+            recArr.Add(New PointLatLng(latbb3, lngbbtemp))
             l = l + 1
         Loop
 
@@ -263,17 +261,17 @@ Partial Public Class GetGeoForm
     Private Sub GetGeoForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim cancel As Boolean = False
 
-        Dim FlickRCacheFolder As String = Application.StartupPath & "\" 'localfolder
-        If Not (System.IO.Directory.Exists(FlickRCacheFolder & "FlickrCache")) Then
-            Directory.CreateDirectory(FlickRCacheFolder & "FlickrCache")
+        Dim AppPath As String = Application.StartupPath & "\" 'localfolder
+        If Not (System.IO.Directory.Exists(AppPath & "FlickrCache")) Then
+            Directory.CreateDirectory(AppPath & "FlickrCache")
         End If
         ' Points FlickrNet's response cache at a FlickrCache folder beside the executable.
-        Cache.CacheLocation = FlickRCacheFolder & "FlickrCache"
+        Cache.CacheLocation = AppPath & "FlickrCache"
 
         BatchQuery.Clear()
 
-        If Not (System.IO.Directory.Exists(FlickRCacheFolder & "Output")) Then
-            Directory.CreateDirectory(FlickRCacheFolder & "Output")
+        If Not (System.IO.Directory.Exists(AppPath & "Output")) Then
+            Directory.CreateDirectory(AppPath & "Output")
         End If
 
         If photodescA Then
@@ -441,9 +439,9 @@ Partial Public Class GetGeoForm
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Me.settingsFileExport, Button2.Click
 
-        Dim FlickRCacheFolder As String = Application.StartupPath & "\"
-        If Not (System.IO.Directory.Exists(FlickRCacheFolder & "Output")) Then
-            Directory.CreateDirectory(FlickRCacheFolder & "Output")
+        Dim AppPath As String = Application.StartupPath & "\"
+        If Not (System.IO.Directory.Exists(AppPath & "Output")) Then
+            Directory.CreateDirectory(AppPath & "Output")
         End If
         Dim pathout As String
         ' "Enter Profile Name" is treated as the placeholder, so export needs a real name.
@@ -517,10 +515,10 @@ Partial Public Class GetGeoForm
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
-        Dim FlickRCacheFolder As String = Application.StartupPath & "\"
+        Dim AppPath As String = Application.StartupPath & "\"
         Dim path As String
-        If Not (System.IO.Directory.Exists(FlickRCacheFolder & "Output")) Then
-            Directory.CreateDirectory(FlickRCacheFolder & "Output")
+        If Not (System.IO.Directory.Exists(AppPath & "Output")) Then
+            Directory.CreateDirectory(AppPath & "Output")
         End If
         ' With no profile chosen, the user picks a settings file directly. Cancelling the dialog
         ' is reported as "File not found."
@@ -529,7 +527,7 @@ Partial Public Class GetGeoForm
             Dim openFileDialog1 As New OpenFileDialog()
 
             openFileDialog1.Title = "Select settings file to be loaded."
-            openFileDialog1.InitialDirectory = FlickRCacheFolder & "Output"
+            openFileDialog1.InitialDirectory = AppPath & "Output"
 
             openFileDialog1.RestoreDirectory = True
 
@@ -546,11 +544,11 @@ Partial Public Class GetGeoForm
         Else
             ' A folder profile takes priority over a flat <name>_settings.txt file of the same
             ' name.
-            If File.Exists(FlickRCacheFolder & "Output\" & ComboBox5.Text.ToString & "\settings.txt") Then
-                path = FlickRCacheFolder & "Output\" & ComboBox5.Text.ToString & "\settings.txt"
+            If File.Exists(AppPath & "Output\" & ComboBox5.Text.ToString & "\settings.txt") Then
+                path = AppPath & "Output\" & ComboBox5.Text.ToString & "\settings.txt"
                 LoadSettingsFile(path)
-            ElseIf File.Exists(FlickRCacheFolder & "Output\" & ComboBox5.Text.ToString & "_settings.txt") Then
-                path = FlickRCacheFolder & "Output\" & ComboBox5.Text.ToString & "_settings.txt"
+            ElseIf File.Exists(AppPath & "Output\" & ComboBox5.Text.ToString & "_settings.txt") Then
+                path = AppPath & "Output\" & ComboBox5.Text.ToString & "_settings.txt"
                 LoadSettingsFile(path)
             Else
                 MsgBox("File not found.")
