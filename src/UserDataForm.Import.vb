@@ -311,7 +311,7 @@ Partial Public Class UserDataForm
 
                 If ids.Length > locationsCol AndAlso ids.Length > userIDCol Then
 
-                    Dim stUserIDTEST As String = ids(userIDCol) 'userID
+                    Dim strUserID As String = ids(userIDCol) 'userID
                     ' Rows are split on every comma, so a field can't contain a comma itself.
                     ' Semicolons in the location are therefore turned into commas here.
                     Dim strLocation As String = Replace(ids(locationsCol), ";", ",") 'Location
@@ -322,31 +322,31 @@ Partial Public Class UserDataForm
 
                     ' Only values containing "@" and shorter than 20 characters count as user IDs;
                     ' this drops header repeats and malformed cells.
-                    If stUserIDTEST.Contains("@") And stUserIDTEST.Length < 20 Then
+                    If strUserID.Contains("@") And strUserID.Length < 20 Then
 
                         ' The first row of an ID decides its status, so a later row of the same
                         ' user with a location does not change it.
-                        If Not LoadedUserIDs.Contains(stUserIDTEST) Then
+                        If Not LoadedUserIDs.Contains(strUserID) Then
 
                             newUserIDs += 1
-                            LoadedUserIDs.Add(stUserIDTEST)
+                            LoadedUserIDs.Add(strUserID)
 
                             ' Locations shorter than two characters, such as "x", count as
                             ' missing, and the user gets status 1.
                             If Not String.IsNullOrEmpty(strLocation) AndAlso strLocation.Length >= 2 Then
 
-                                If Not LoadedUserLocations.Contains(stUserIDTEST) Then
-                                    LoadedUserLocations.Add(stUserIDTEST)
+                                If Not LoadedUserLocations.Contains(strUserID) Then
+                                    LoadedUserLocations.Add(strUserID)
                                 End If
 
-                                UserLocationDict(stUserIDTEST) = strLocation
-                                UserLocationDict_New(stUserIDTEST) = strLocation
+                                UserLocationDict(strUserID) = strLocation
+                                UserLocationDict_New(strUserID) = strLocation
                                 ' This can add IDs that were not in the index before, and it
                                 ' overwrites any earlier status but 4, which is kept.
-                                If Not IndexDict.ContainsKey(stUserIDTEST) OrElse IndexDict(stUserIDTEST) <> 4 Then IndexDict(stUserIDTEST) = 2
+                                If Not IndexDict.ContainsKey(strUserID) OrElse IndexDict(strUserID) <> 4 Then IndexDict(strUserID) = 2
 
-                            ElseIf Not IndexDict.ContainsKey(stUserIDTEST) OrElse IndexDict(stUserIDTEST) <> 4 Then
-                                IndexDict(stUserIDTEST) = 1
+                            ElseIf Not IndexDict.ContainsKey(strUserID) OrElse IndexDict(strUserID) <> 4 Then
+                                IndexDict(strUserID) = 1
                             End If
 
 
@@ -664,14 +664,14 @@ Partial Public Class UserDataForm
 
             ' The search covers the chosen folder and its direct subfolders only; deeper levels
             ' are not searched.
-            Dim dirTEST As New DirectoryInfo(photoPath)
+            Dim dirRoot As New DirectoryInfo(photoPath)
             Dim dirs As DirectoryInfo()
-            dirs = dirTEST.GetDirectories
+            dirs = dirRoot.GetDirectories
 
             ' ReDim Preserve with the old length as the upper bound adds one slot, which then
             ' receives the root folder itself.
             ReDim Preserve dirs(dirs.Length)
-            dirs(dirs.Length - 1) = dirTEST
+            dirs(dirs.Length - 1) = dirRoot
 
             For Each subdir As DirectoryInfo In dirs
 
@@ -724,7 +724,7 @@ Partial Public Class UserDataForm
     Private Function importUserIDsFromPhotoData(ByVal strPathName As String) As Integer
 
         Dim sr_DataInput As System.IO.StreamReader = New System.IO.StreamReader(strPathName)
-        Dim didIt As Boolean = False
+        Dim userIDColFound As Boolean = False
 
         Dim s As String = sr_DataInput.ReadLine
         Dim ids_s As String() = s.Split(New Char() {","c})
@@ -733,11 +733,11 @@ Partial Public Class UserDataForm
         Dim newUserIDs As Integer = 0
 
         For Each strTitle As String In ids_s
-            If strTitle = "UserID" Then didIt = True : Exit For
+            If strTitle = "UserID" Then userIDColFound = True : Exit For
             col += 1
         Next
 
-        If didIt = True Then
+        If userIDColFound = True Then
             'go on!
 
             While sr_DataInput.Peek <> -1
@@ -746,25 +746,25 @@ Partial Public Class UserDataForm
 
                 If ids.Length > col Then
 
-                    Dim stUserIDTEST As String = ids(col) 'userID
+                    Dim strUserID As String = ids(col) 'userID
 
-                    If stUserIDTEST.Contains("@") And stUserIDTEST.Length < 20 Then
+                    If strUserID.Contains("@") And strUserID.Length < 20 Then
 
-                        If Not LoadedUserIDs.Contains(stUserIDTEST) Then
+                        If Not LoadedUserIDs.Contains(strUserID) Then
 
-                            LoadedUserIDs.Add(stUserIDTEST)
+                            LoadedUserIDs.Add(strUserID)
 
                             ' New IDs go into both dictionaries with status 0. Known IDs add one
                             ' to the tally slot equal to their status, so a status outside 0 to 5
                             ' would fail.
-                            If Not IndexDict.ContainsKey(stUserIDTEST) Then
+                            If Not IndexDict.ContainsKey(strUserID) Then
 
-                                IndexDict.Item(stUserIDTEST) = 0
-                                IndexDict_New.Item(stUserIDTEST) = 0
+                                IndexDict.Item(strUserID) = 0
+                                IndexDict_New.Item(strUserID) = 0
                                 newUserIDs += 1
 
                             Else
-                                resultcaseLoadedList(IndexDict.Item(stUserIDTEST)) += 1
+                                resultcaseLoadedList(IndexDict.Item(strUserID)) += 1
 
                             End If
 

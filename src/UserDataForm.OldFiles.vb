@@ -29,7 +29,7 @@ Partial Public Class UserDataForm
         Dim UserFile As StreamReader = New StreamReader(strPathName)
         Dim ErrFlag As Boolean = False
         Dim outFileTitle As String
-        Dim outFileName As String = UserFile.ReadLine
+        Dim headerLine As String = UserFile.ReadLine
 
         Dim RecordCount As Integer = 0
         Dim HasQuote As Integer = 0
@@ -39,16 +39,16 @@ Partial Public Class UserDataForm
         Dim UserDataLine As String
         Dim UserStringValues() As String
 
-        Dim tmpDTGPath As String = IO.Path.GetDirectoryName(strPathName)
+        Dim strFolder As String = IO.Path.GetDirectoryName(strPathName)
         Dim outputFileTitle As String = strPathName.Substring(strPathName.LastIndexOf("\"c) + 1)
         AllTextFileValues = ""
         Dim RecordsWritten As Integer = 0
 
         ' The output goes in the same folder, named by turning the leading 000M or 000N of the
         ' title into 000R, so 000M_Trip.txt becomes 000R_Trip.txt.
-        Dim outputFile As StreamWriter = New StreamWriter(tmpDTGPath & "\" & "000R" & IO.Path.GetFileName(outputFileTitle).Substring(4))
+        Dim outputFile As StreamWriter = New StreamWriter(strFolder & "\" & "000R" & IO.Path.GetFileName(outputFileTitle).Substring(4))
 
-        outputFile.WriteLine(outFileName)
+        outputFile.WriteLine(headerLine)
 
         While UserFile.Peek <> -1
 
@@ -118,7 +118,7 @@ Partial Public Class UserDataForm
     ''' </summary>
     Private Sub loadOldGeocodeData() Handles Button14.Click
 
-        Dim outputFamousName As String
+        Dim strPathName As String
         Dim strFolder As String = AppPath & "Output\02_UserData\02_GeocodeData\"
         Dim GeoFilesLoaded As Integer = 0
         Dim strFile As String
@@ -130,13 +130,13 @@ Partial Public Class UserDataForm
 
         Dim GeocodeFileList As New List(Of String)()
         For Each strFile In Directory.GetFiles(strFolder)
-            outputFamousName = strFile
+            strPathName = strFile
             strFile = strFile.Substring(strFile.LastIndexOf("\"c) + 1)
             ' Like matches wildcards against the bare file name: names containing GridCoordinates,
             ' log or settings are skipped, and only names ending in .txt are kept.
             If strFile Like "*GridCoordinates*" = False And strFile Like "*log*" = False And
             strFile Like "*settings*" = False And strFile.Substring(strFile.Length - 4) = ".txt" Then
-                GeocodeFileList.Add(outputFamousName)
+                GeocodeFileList.Add(strPathName)
             End If
         Next
 

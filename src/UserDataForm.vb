@@ -108,14 +108,14 @@ Partial Public Class UserDataForm
                 strArrTmp = line.Split(",")
                 If strArrTmp.Length > 1 Then
                     Dim id As String = strArrTmp(0)
-                    Dim upi As Integer = CInt(Val(strArrTmp(1)))
-                    IndexDict(id) = upi
+                    Dim status As Integer = CInt(Val(strArrTmp(1)))
+                    IndexDict(id) = status
                     ' A status outside 0 to 5 is still stored in IndexDict but is not counted, and
                     ' a message box reports it.
-                    If upi >= 0 And upi < 6 Then
-                        resultcaseList(upi) += 1
+                    If status >= 0 And status < 6 Then
+                        resultcaseList(status) += 1
                     Else
-                        MsgBox(" UserIndex entry for " & id & " is outside the allowed range (" & upi & ").")
+                        MsgBox(" UserIndex entry for " & id & " is outside the allowed range (" & status & ").")
                     End If
 
                 End If

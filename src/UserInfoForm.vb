@@ -53,8 +53,8 @@ Public Class UserInfoForm
 
         Dim f As New Flickr(ApiKeyn, ApiSecretn)
         Dim dlg As New OpenFileDialog
-        Dim usernamearchive, usernamefile As String
-        usernamearchive = ""
+        Dim usernamepath, usernamefile As String
+        usernamepath = ""
         usernamefile = ""
         ' A key typed on this form clears limited, which lifts the 500-user cap applied when
         ' TextBox2 is validated.
@@ -72,7 +72,7 @@ Public Class UserInfoForm
         dlg.InitialDirectory = AppPath & "Input"
         dlg.Filter = "Text Files (*.txt)|*.txt"
         If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
-            usernamearchive = dlg.FileName
+            usernamepath = dlg.FileName
             usernamefile = System.IO.Path.GetFileName(dlg.FileName)
         Else
             Exit Sub
@@ -87,7 +87,7 @@ Public Class UserInfoForm
         OutputTextbox.Invalidate()
         Me.Refresh()
 
-        UserNameArray = FileToArray(usernamearchive)
+        UserNameArray = FileToArray(usernamepath)
         UserListLength = UserNameArray.GetUpperBound(0)
 
         ' Range and file name are filled only when empty, so values typed earlier survive a new
