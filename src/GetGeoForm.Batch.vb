@@ -185,10 +185,8 @@ Partial Public Class GetGeoForm
             Dim w_tile As Double = searchOptions.BoundaryBox.MinimumLongitude
             ' In the tile loop, latitude_n is the current tile's north edge, stile_n its south
             ' edge, longitude_n its west edge and etile_n its east edge.
-            Dim ctile_n As Double = 0
             Dim stile_n As Double = 0
             Dim etile_n As Double = 0
-            Dim wtile_n As Double = 0
             Dim finished As Boolean = False
             Dim _tilesize As Single = Val(TextBox10.Text)
             ' Without a tile size the grid below cannot be counted, so the batch stops here.

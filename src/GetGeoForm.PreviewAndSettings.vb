@@ -142,7 +142,7 @@ Partial Public Class GetGeoForm
         Dim l As Integer = 1
         Dim overlay As New GMap.NET.WindowsForms.GMapOverlay(GMapControl1, "polygons")
         'polygons
-        Dim rectArr As New List(Of PointLatLng), rect As List(Of PointLatLng), recArr As New List(Of PointLatLng)
+        Dim rectArr As New List(Of PointLatLng), recArr As New List(Of PointLatLng)
         'add begin and end point
 
         rectArr.Add(New PointLatLng(latbbmax, lngbbmin))
@@ -522,7 +522,7 @@ Partial Public Class GetGeoForm
         End If
         ' With no profile chosen, the user picks a settings file directly. Cancelling the dialog
         ' is reported as "File not found."
-        If ComboBox5.Text.ToString = "Select Profile" Then
+        If ComboBox5.Text = "Select Profile" Then
 
             Dim openFileDialog1 As New OpenFileDialog()
 
@@ -544,11 +544,11 @@ Partial Public Class GetGeoForm
         Else
             ' A folder profile takes priority over a flat <name>_settings.txt file of the same
             ' name.
-            If File.Exists(AppPath & "Output\" & ComboBox5.Text.ToString & "\settings.txt") Then
-                path = AppPath & "Output\" & ComboBox5.Text.ToString & "\settings.txt"
+            If File.Exists(AppPath & "Output\" & ComboBox5.Text & "\settings.txt") Then
+                path = AppPath & "Output\" & ComboBox5.Text & "\settings.txt"
                 LoadSettingsFile(path)
-            ElseIf File.Exists(AppPath & "Output\" & ComboBox5.Text.ToString & "_settings.txt") Then
-                path = AppPath & "Output\" & ComboBox5.Text.ToString & "_settings.txt"
+            ElseIf File.Exists(AppPath & "Output\" & ComboBox5.Text & "_settings.txt") Then
+                path = AppPath & "Output\" & ComboBox5.Text & "_settings.txt"
                 LoadSettingsFile(path)
             Else
                 MsgBox("File not found.")

@@ -117,7 +117,6 @@ Partial Public Class GetGeoForm
         ' query is finished.
         ExitQuery = False
 
-        Dim i, j As Integer
         Dim answer As Integer
         Dim collection As PhotoCollection = Nothing
         Dim counts As Integer
@@ -167,7 +166,7 @@ Run_Loop:
                     ' call returns as for any other error.
                     If counts < 3 Then
                         counts = counts + 1
-                        Outputtextbox.Text &= "General WebException occured: " & response.StatusCode.ToString & " - " & x.Message.ToString & "Repeating query in 2 Seconds.." & vbCrLf
+                        Outputtextbox.Text &= "General WebException occured: " & response.StatusCode.ToString & " - " & x.Message & "Repeating query in 2 Seconds.." & vbCrLf
                         Threading.Thread.Sleep(2000)
                         GoTo Run_Loop
                     End If
@@ -354,8 +353,6 @@ Run_Loop:
         Outputtextbox.Invalidate()
         Me.Refresh()
 
-        j = 2
-        i = pages
         ' Remember the date of the oldest pulled photo in this batch. Then, the next batch will start pulling from this date
         For Each myPhoto As Photo In myPhotos
             ' Keeps the earliest date in the batch that is still before the current maxdate and
@@ -558,10 +555,10 @@ Run_Loop:
             highlong = Math.Min(highlong, 180)
             ' Output mapping: TextBox6 and TextBox5 get the low and high latitude, TextBox3 and
             ' TextBox2 the low and high longitude.
-            TextBox6.Text = CType(lowlat, String)
-            TextBox5.Text = CType(highlat, String)
-            TextBox3.Text = CType(lowlong, String)
-            TextBox2.Text = CType(highlong, String)
+            TextBox6.Text = lowlat
+            TextBox5.Text = highlat
+            TextBox3.Text = lowlong
+            TextBox2.Text = highlong
         Else
             ' Radius mode: it greys out and clears the box fields and moves the width value into
             ' the radius field before clearing the width.

@@ -87,7 +87,7 @@ Partial Public Class GetGeoForm
         If radiobutton1.checked = True Then
             myOptions.Latitude = latitude.Text
             myOptions.Longitude = longtitude.Text
-            myOptions.Radius = CType(Val(radius.Text), Single)
+            myOptions.Radius = Val(radius.Text)
         Else
 
             ' Val reads only a dot as the decimal separator and stops at the first character it

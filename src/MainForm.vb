@@ -24,12 +24,12 @@ Partial Public Class MainForm
 		uploadform1.Show()
 	End Sub
 
-	Private Sub UpdateFormButton_Click(sender As Object, e As EventArgs) Handles Button4.Click
+	Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
 		Dim GetGeoForm1 As New GetGeoForm
 		GetGeoForm1.Show()
 	End Sub
 
-	Private Sub UpdateFormButton_Click2(sender As Object, e As EventArgs) Handles Button9.Click
+	Private Sub Button9_Click(sender As Object, e As EventArgs) Handles Button9.Click
 		Dim UserDataForm1 As New UserDataForm
 		UserDataForm1.Show()
 	End Sub

@@ -12,10 +12,10 @@ Public Class ShutdownForm
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         timeleft -= 1
         If timeleft = 0 Then
-            Dim proc = Process.Start("shutdown", "-s -f -t 00")
+            Process.Start("shutdown", "-s -f -t 00")
             Application.Exit()
         Else
-            Label6.Text = "The Computer will shut down in " & CType(timeleft, String) & " seconds.. "
+            Label6.Text = "The Computer will shut down in " & timeleft & " seconds.. "
 
         End If
     End Sub
@@ -28,7 +28,7 @@ Public Class ShutdownForm
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         Timer1.Enabled = False
-        Dim proc = Process.Start("shutdown", "-s -f -t 00")
+        Process.Start("shutdown", "-s -f -t 00")
         Application.Exit()
     End Sub
 End Class

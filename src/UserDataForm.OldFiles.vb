@@ -27,13 +27,7 @@ Partial Public Class UserDataForm
         ' France,48.85; with false the split also breaks at the quoted comma, giving Paris,
         ' France,48.85.
         Dim UserFile As StreamReader = New StreamReader(strPathName)
-        Dim ErrFlag As Boolean = False
-        Dim outFileTitle As String
         Dim headerLine As String = UserFile.ReadLine
-
-        Dim RecordCount As Integer = 0
-        Dim HasQuote As Integer = 0
-        Dim AdditionalFields As Integer = 0
 
         Dim AllTextFileValues As String
         Dim UserDataLine As String
@@ -320,7 +314,7 @@ Public Class FileFolderDialog
                 For Each sfile As String In m_dialog.FileNames
                     Try
                         If (IO.File.Exists(sfile)) Then
-                            ret.Append(sfile & System.Convert.ToString(";"))
+                            ret.Append(sfile & ";")
                         End If
                     Catch ex As Exception
 
