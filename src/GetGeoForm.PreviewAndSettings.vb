@@ -139,7 +139,6 @@ Partial Public Class GetGeoForm
         lngbb3 = lngbbmin
         bbcount = 1
 
-        Dim l As Integer = 1
         Dim overlay As New GMap.NET.WindowsForms.GMapOverlay(GMapControl1, "polygons")
         'polygons
         Dim rectArr As New List(Of PointLatLng), recArr As New List(Of PointLatLng)
@@ -184,14 +183,12 @@ Partial Public Class GetGeoForm
             'build rectangle
             recArr.Add(New PointLatLng(latbb3, lngbbtemp))
             recArr.Add(New PointLatLng(latbb3, lngbb3))
-            l = l + 1
             latbb3 = latbb3 - CSng(Val(TextBox10.Text)) * 1000 / 111120
             If latbb3 < latbb2 Then latbb3 = latbb2
             'build rectangle
 
             recArr.Add(New PointLatLng(latbb3, lngbb3))
             recArr.Add(New PointLatLng(latbb3, lngbbtemp))
-            l = l + 1
         Loop
 
         
